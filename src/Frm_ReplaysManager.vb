@@ -1,0 +1,109 @@
+Imports System.Runtime.InteropServices
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class Frm_ReplaysManager
+    Inherits System.Windows.Forms.Form
+
+    'Требуется конструктором форм Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents Button_ResetIndex As Button
+    Friend WithEvents AddAllToFavouritesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SeeInMainFormToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Label_DropHere As Label
+    Friend WithEvents Button_Сумма As Button
+    Friend WithEvents Button_RescanCollection As Button
+    Friend WithEvents ComboBox1 As ComboBox
+    Friend WithEvents BW_AutoCheckForNewFiles As System.ComponentModel.BackgroundWorker
+    Friend WithEvents TabControl2 As TabControl
+    Friend WithEvents TabPage_Tree As TabPage
+    Friend WithEvents TabPage_ColumnsPrefs As TabPage
+    Friend WithEvents TabPage_IndexPrefs As TabPage
+    Friend WithEvents Button_LastBattleDay As Button
+    Friend WithEvents Label_CurrentDay As Label
+    Friend WithEvents Button_NextDay As Button
+    Friend WithEvents Button_PrevDay As Button
+    Friend WithEvents GroupBox12 As GroupBox
+    Friend WithEvents CheckBox_Месяцы As CheckBox
+
+#Region "Объявление переменных"
+	Dim Cancel_cur As Cursor
+
+	Friend Property VirTable As DataTable
+
+	Private Property VirTableForSortCheck As DataTable
+
+	''' <summary>
+	''' List.Contains compares these strings ordinally and case-sensitively, so an entry matches
+	''' only the exact same text.
+	''' </summary>
+	Private Property ЧисловыеСтолбцы As List(Of String)
+	Private Property ЦентрированныеСтолбцы As List(Of String)
+	Private Property СтолбцыТолькоДляСлучайныхБоёв As List(Of String)
+	Private Property СтолбцыТолькоДляРежимовСНаградами As List(Of String)
+
+	Private Property КоллекцияЕщёНеЗагружена As Boolean
+	''' <summary>
+	''' A Dictionary keeps one value per filter name. Add with an existing name throws
+	''' ArgumentException, while the indexer replaces the old value.
+	''' </summary>
+	Private Property FilterList As Dictionary(Of String, String) '? имя_фильтра + value_фильтра
+	Private Property FavouritesFilterList As Dictionary(Of String, String) '? имя_фильтра + value_фильтра
+	Private Property FavouriteFolder As String '? папка с избранными реплеями
+	Private Property FixedWidthForColumns As Dictionary(Of String, Integer)
+
+	Friend Property prevColumnName As String
+	Friend Property prevCellValue As String
+
+	Dim ТекущаяДатаБоёв As String
+	Dim ПредыдущаяДатаБоёв As String
+	Dim СледующаяДатаБоёв As String
+
+	Dim ТекущийМесяцБоёв As String
+	Dim ПредыдущийМесяцБоёв As String
+	Dim СледующийМесяцБоёв As String
+
+	Dim курсорНадТаблицей As Integer
+
+	Private Property FoldersToScan As List(Of String)
+
+
+	Dim сделатьПаузу As Boolean
+	Dim завершитьПрогноз As Boolean
+	Dim прогноз As String
+
+	Dim высота As Integer
+	Dim statusPict As Bitmap
+
+    'Любая строка в гриде - по сути наш единственный результат, для которого всё уже рассчитано в таблице
+    Dim CurrentResults As SummaryResults
+    'В этой коллекции собираем строчки, которые идут в сумму
+
+#End Region
+
+#Region "Подключаем курсоры"
+	''' <summary>
+	''' The Unicode CharSet matches the W entry point, so the path is passed as UTF-16. A file that
+	''' cannot be loaded gives IntPtr.Zero, which must be checked before the handle is wrapped in a
+	''' Cursor.
+	''' </summary>
+	<DllImport("user32.dll", EntryPoint:="LoadCursorFromFileW", CharSet:=CharSet.Unicode)> Public Shared Function LoadCursorFromFile(ByVal str As String) As IntPtr
+	End Function
+
+#End Region
+
+#Region "Для прогрессбара на таскбаре"
+	''' <summary>
+	''' Binds GetTickCount64, which counts milliseconds since system start in 64 bits. Unlike the
+	''' 32-bit GetTickCount, it does not wrap after about 49.7 days. The unsigned result is read as
+	''' a signed Long, and the sign bit would only be reached after about 292 million years of
+	''' uptime.
+	''' </summary>
+	<DllImport("kernel32", EntryPoint:="GetTickCount64", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
+	Public Shared Function GetTickCount() As Long
+    End Function
+
+#End Region
+
+
+    End Class

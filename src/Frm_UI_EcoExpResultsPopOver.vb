@@ -1,0 +1,15 @@
+Public Class Frm_UI_EcoExpResultsPopOver
+    Private Sub Frm_UI_EcoExpResultsPopOver_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Paint()
+    End Sub
+    Private Sub Button_RePaint_Click(sender As Object, e As EventArgs) Handles Button_RePaint.Click
+        Paint()
+    End Sub
+    ''' <summary>
+    ''' Replaces the background with a newly built image on every call, including each RE click.
+    ''' </summary>
+    Public Sub Paint()
+        Dim drawing As New Cls_РисованиеИнтерфейса
+        BackgroundImage = drawing.ЭкономикуОпыт()
+    End Sub
+End Class
