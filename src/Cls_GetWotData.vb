@@ -43,19 +43,19 @@ Public Class Cls_GetWotData
         номерСтроки = указательВерсийКлиента.IndexOf(clientVersionForPlay)
         If номерСтроки > -1 Then Return clientVersionForPlay
 
-        Dim ver As Long = ПересчитатьВерсиюКлиентаВЧисло(clientVersionForPlay)
+        Dim ver As Long = ConvertVerToUniversalLong(clientVersionForPlay)
 
         Dim count As Integer = указательВерсийКлиента.Count
         Dim n_ As Long
         Dim v As String
         ' Walks the list from newest to oldest, so the list must be in ascending version order.
-        ' Entries are compared by ПересчитатьВерсиюКлиентаВЧисло. The first entry not above the
+        ' Entries are compared by ConvertVerToUniversalLong. The first entry not above the
         ' request decides: an equal one is returned, and a lower one means the next newer entry is
         ' used. With 0.9.10, 0.9.12, 0.9.15, a request for 0.9.13 stops at 0.9.12 (i = 1) and
         ' returns index 3 - 1 = 2, which is 0.9.15.
         For i = 0 To count - 1
             v = указательВерсийКлиента(count - 1 - i)
-            n_ = ПересчитатьВерсиюКлиентаВЧисло(v)
+            n_ = ConvertVerToUniversalLong(v)
             Select Case n_
                 Case Is = ver
                     Return v
@@ -89,7 +89,7 @@ Public Class Cls_GetWotData
         номерСтроки = указательВерсийКлиента.IndexOf(clientVersionForPlay)
         If номерСтроки > -1 Then Return clientVersionForPlay
 
-        Dim ver As Long = ПересчитатьВерсиюКлиентаВЧисло(clientVersionForPlay)
+        Dim ver As Long = ConvertVerToUniversalLong(clientVersionForPlay)
 
         Dim count As Integer = указательВерсийКлиента.Count
         Dim n_ As Long
@@ -97,7 +97,7 @@ Public Class Cls_GetWotData
         ' Same rounding as ВычислитьВерсиюДляИконкиТанка, but over the big-icon version list.
         For i = 0 To count - 1
             v = указательВерсийКлиента(count - 1 - i)
-            n_ = ПересчитатьВерсиюКлиентаВЧисло(v)
+            n_ = ConvertVerToUniversalLong(v)
             Select Case n_
                 Case Is = ver
                     Return v
@@ -128,7 +128,7 @@ Public Class Cls_GetWotData
         номерСтроки = указательВерсийКлиента.IndexOf(clientVersion)
         If номерСтроки > -1 Then Return clientVersion    'проверяем - если требуется ПОЛНОЕ совпадение версии без пересчётов [0.9.17.1.1]
 
-        Dim ver As Long = ПересчитатьВерсиюКлиентаВЧисло(clientVersion)
+        Dim ver As Long = ConvertVerToUniversalLong(clientVersion)
 
         Dim count As Integer = указательВерсийКлиента.Count
         Dim n_ As Long
@@ -137,7 +137,7 @@ Public Class Cls_GetWotData
         ' chosen entry.
         For i = 0 To count - 1
             v = указательВерсийКлиента(count - 1 - i)
-            n_ = ПересчитатьВерсиюКлиентаВЧисло(v)
+            n_ = ConvertVerToUniversalLong(v)
             Select Case n_
                 Case Is = ver
                     clientVersion = v
@@ -477,7 +477,7 @@ Public Class Cls_GetWotData
     End Function
 
     'Секция Функций-Процедур для обслуживания функций шейпинга извлечения данных из строк статистики Боя игрока
-    Private Function ПолучитьКодИмениФайлаИзМатрицы(код As String, версияКлиента As String, picts)
+    Private Function ПолучитьКодИмениФайлаИзМатрицы(код As String, версияКлиента As String, picts As Object)
         ' Returns "noImage" when the code or the exact version string is absent, so callers build
         ' names like "vehicle_noImage.png".
         Dim res As String = "noImage", ккарты As Long, вверсии As Long
@@ -504,7 +504,7 @@ Public Class Cls_GetWotData
         End If
         Return res
     End Function
-    Private Function ПолучитьКодИмениФайлаИзМатрицы_Long(код As String, версияКлиента As Long, picts)
+    Private Function ПолучитьКодИмениФайлаИзМатрицы_Long(код As String, версияКлиента As Long, picts As Object)
         Dim res As String = "noImage", ккарты As Long, вверсии As Long
         ккарты = Array.IndexOf(picts.указательКодов, код)
         ' The version list here holds numbers in ConvertVerToUniversalLong form as strings, so the
@@ -522,7 +522,7 @@ Public Class Cls_GetWotData
         Return res
     End Function
 
-    Private Function ПолучитьСтрокуОписанийИзМатрицы(код As String, версияКлиента As String, ByRef textKeys, ByRef textStrings) As String
+    Private Function ПолучитьСтрокуОписанийИзМатрицы(код As String, версияКлиента As String, ByRef textKeys As Object, ByRef textStrings As Object) As String
         Dim ккарты As Integer, вверсии As Integer
         ккарты = Array.IndexOf(textKeys.указательКодов, код)
         вверсии = Array.IndexOf(textKeys.указательВерсийКлиента, версияКлиента)

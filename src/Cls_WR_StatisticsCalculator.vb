@@ -368,6 +368,17 @@ Public Class Cls_WR_StatisticsCalculator
         result = Replace(result, ".", ",")
         Return result
     End Function
+
+    ''' <summary>
+    ''' The column of the WN8 table whose header (row 0) is that value type, e.g. "expDamage" gives 4.
+    ''' </summary>
+    Private Function ПолучитьИндекс_wn8_заголовка_ПоТипу(типЗначения As String) As Integer
+        Dim книгаСтатистик As New cls_DATA_statistics
+        For i = 0 To книгаСтатистик.КолвоСтолбцов_infoForWn8() - 1
+            If книгаСтатистик.ПолучитьЗначениеWN8(0, i) = типЗначения Then Return i
+        Next
+        Return -1
+    End Function
     Private Function РассчитатьРейтингEFF(TIER As Double, damage_dealt As Double, frags As Double, spotted As Double, capture_points As Double, dropped_capture_points As Double, battles As Double) As Double
         Try
             Dim averageDMG = damage_dealt / battles

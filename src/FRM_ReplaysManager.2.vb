@@ -21,6 +21,8 @@ Partial Public Class Frm_ReplaysManager
     ''' <summary>
     ''' These lists are not exclusive. A column such as ResultAssistForMarks is here and also in the
     ''' random-battle list below.
+	''' List.Contains compares these strings ordinally and case-sensitively, so an entry matches
+	''' only the exact same text.
     ''' </summary>
     Private _ЧисловыеСтолбцы As List(Of String) = New List(Of String) From {
         ColumnNames.ResultFrags,
@@ -83,6 +85,10 @@ Partial Public Class Frm_ReplaysManager
 
     Private Property КоллекцияЕщёНеЗагружена As Boolean = True
 
+	''' <summary>
+	''' A Dictionary keeps one value per filter name. Add with an existing name throws
+	''' ArgumentException, while the indexer replaces the old value.
+	''' </summary>
     Private _FilterList As New Dictionary(Of String, String)
     Private _FavouritesFilterList As New Dictionary(Of String, String)
 

@@ -366,7 +366,6 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
 
 
 
-    Private Property VirTable As DataTable
 
 #Region "Кнопочки над DGV"
 
@@ -456,7 +455,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
         Else
             Dim code = Convert.ToInt32(thisType)
             Dim lensList = New List(Of Integer)
-            For Each Len In RePaColl.PacketsTypeLenDict(code).Keys
+            For Each Len As Integer In RePaColl.PacketsTypeLenDict(code).Keys
                 lensList.Add(Len)
                 TypeLensSum += RePaColl.PacketsTypeLenDict(code)(Len)
             Next

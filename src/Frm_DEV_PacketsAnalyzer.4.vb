@@ -3,7 +3,6 @@ Imports System.IO
 Partial Public Class Frm_DEV_PacketsAnalyzer
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents VirTable As DataTable
 
 
 #Region "ИНТЕРПРЕТАЦИЯ ЗНАЧЕНИЙ"

@@ -4,18 +4,36 @@ Imports System.IO
 Partial Public Class Frm_ReplaysManager
     Inherits System.Windows.Forms.Form
 
-    Public Declare Unicode Function LoadCursorFromFile Lib "user32.dll" Alias "LoadCursorFromFileW" (ByVal str As String) As IntPtr
-    Private Property VirTable As DataTable
-    Private Property VirTableForSortCheck As DataTable
     Private ReadOnly Property ЧисловыеСтолбцы As List(Of String)
+        Get
+            Return _ЧисловыеСтолбцы
+        End Get
+    End Property
     Private ReadOnly Property ЦентрированныеСтолбцы As List(Of String)
+        Get
+            Return _ЦентрированныеСтолбцы
+        End Get
+    End Property
     Private ReadOnly Property СтолбцыТолькоДляСлучайныхБоёв As List(Of String)
-    Private Property СтолбцыТолькоДляРежимовСНаградами As List(Of String)
-    Private Property КоллекцияЕщёНеЗагружена As Boolean
+        Get
+            Return _СтолбцыТолькоДляСлучайныхБоёв
+        End Get
+    End Property
     Private ReadOnly Property FilterList As Dictionary(Of String, String)
+        Get
+            Return _FilterList
+        End Get
+    End Property
     Private ReadOnly Property FavouritesFilterList As Dictionary(Of String, String)
-    Private Property FavouriteFolder As String
+        Get
+            Return _FavouritesFilterList
+        End Get
+    End Property
     Private ReadOnly Property FixedWidthForColumns As Dictionary(Of String, Integer)
+        Get
+            Return _FixedWidthForColumns
+        End Get
+    End Property
 
 
     Private Sub Frm_ReplaysManager_Load(sender As Object, e As EventArgs) Handles MyBase.Load

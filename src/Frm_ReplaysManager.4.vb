@@ -9,9 +9,7 @@ Partial Public Class Frm_ReplaysManager
 
 
 
-    Private Property VirTable As DataTable
 
-    Private Property FavouriteFolder As String
 
 #End Region
 

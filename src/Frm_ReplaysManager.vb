@@ -29,31 +29,7 @@ Partial Public Class Frm_ReplaysManager
 #Region "Объявление переменных"
 	Dim Cancel_cur As Cursor
 
-	Friend Property VirTable As DataTable
 
-	Private Property VirTableForSortCheck As DataTable
-
-	''' <summary>
-	''' List.Contains compares these strings ordinally and case-sensitively, so an entry matches
-	''' only the exact same text.
-	''' </summary>
-	Private Property ЧисловыеСтолбцы As List(Of String)
-	Private Property ЦентрированныеСтолбцы As List(Of String)
-	Private Property СтолбцыТолькоДляСлучайныхБоёв As List(Of String)
-	Private Property СтолбцыТолькоДляРежимовСНаградами As List(Of String)
-
-	Private Property КоллекцияЕщёНеЗагружена As Boolean
-	''' <summary>
-	''' A Dictionary keeps one value per filter name. Add with an existing name throws
-	''' ArgumentException, while the indexer replaces the old value.
-	''' </summary>
-	Private Property FilterList As Dictionary(Of String, String) '? имя_фильтра + value_фильтра
-	Private Property FavouritesFilterList As Dictionary(Of String, String) '? имя_фильтра + value_фильтра
-	Private Property FavouriteFolder As String '? папка с избранными реплеями
-	Private Property FixedWidthForColumns As Dictionary(Of String, Integer)
-
-	Friend Property prevColumnName As String
-	Friend Property prevCellValue As String
 
 	Dim ТекущаяДатаБоёв As String
 	Dim ПредыдущаяДатаБоёв As String
@@ -65,14 +41,12 @@ Partial Public Class Frm_ReplaysManager
 
 	Dim курсорНадТаблицей As Integer
 
-	Private Property FoldersToScan As List(Of String)
 
 
 	Dim сделатьПаузу As Boolean
 	Dim завершитьПрогноз As Boolean
 	Dim прогноз As String
 
-	Dim высота As Integer
 	Dim statusPict As Bitmap
 
     'Любая строка в гриде - по сути наш единственный результат, для которого всё уже рассчитано в таблице

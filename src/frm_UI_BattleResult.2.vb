@@ -4,7 +4,6 @@ Partial Public Class frm_UI_BattleResult
     'Является обязательной для конструктора форм Windows Forms
 
     Dim СменитьРеплейЧерезОстановкуСбораСтаты As Boolean = False
-    Public WithEvents _Шрифты As New cls_Шрифты
 
     ''' <summary>
     ''' The pop-up windows are built once with this form and then reused. WithEvents lets their
@@ -76,11 +75,6 @@ Partial Public Class frm_UI_BattleResult
 
     Dim ПоследняяПоказаннаяАчивка As String = ""
 
-    ''' <summary>
-    ''' This is created with the form, so callers find a description window ready unless another one
-    ''' is assigned.
-    ''' </summary>
-    Public Property ФормаОписанияАчивки As frm_UI_PopUp_AchieveDescription = New frm_UI_PopUp_AchieveDescription
 
     Public Sub New()
         InitializeComponent()

@@ -8,7 +8,15 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
     Public ReadOnly Property ОписаниеШеврона As frm_UI_PopUp_Badge 'отдельная функия для формирования настраиваемой подсказки для значка игрока ,теперь по клику на шеврон наводим подсказку
+        Get
+            Return _ОписаниеШеврона
+        End Get
+    End Property
     Public ReadOnly Property ОписаниеАнонима As Frm_UI_PopUp_Anonim
+        Get
+            Return _ОписаниеАнонима
+        End Get
+    End Property
     Public Property выбранныйВТаблице_BattleID As String
         Set(value As String)
             ' Setting the battle ID also looks up and stores the matching WGID, so the two values

@@ -124,7 +124,11 @@ Partial Public Class frm_UI_BattleResult
     Private dt2_mouse_Row As Integer
     Private dt2_mouse_Column As Integer
 
-    Private WithEvents _ФормаОписанияАчивки As frm_UI_PopUp_AchieveDescription
+    ''' <summary>
+    ''' This is created with the form, so callers find a description window ready unless another one
+    ''' is assigned.
+    ''' </summary>
+    Private WithEvents _ФормаОписанияАчивки As New frm_UI_PopUp_AchieveDescription
 
 
 End Class

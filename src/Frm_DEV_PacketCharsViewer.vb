@@ -1,0 +1,3 @@
+Public Class Frm_DEV_PacketCharsViewer
+
+End Class

@@ -1,0 +1,45 @@
+''' <summary>
+''' What the windows share: the colours of the interface and of the ratings, the program's state
+''' flags, placing windows and writing text files.
+''' </summary>
+Public Module Mod_Глобальный
+    Public textColor As Color = Color.FromArgb(200, 200, 190)
+    Public fonColor As Color = Color.FromArgb(25, 20, 18)
+
+    ''' <summary>The rating scale, from the worst to the unique.</summary>
+    Public col_1_very_bad As Color = Color.FromArgb(254, 14, 0)
+    Public col_2_bad As Color = Color.FromArgb(254, 121, 3)
+    Public col_3_normal As Color = Color.FromArgb(248, 244, 0)
+    Public col_4_good As Color = Color.FromArgb(96, 255, 0)
+    Public col_5_very_good As Color = Color.FromArgb(2, 201, 179)
+    Public col_6_unique As Color = Color.FromArgb(208, 66, 243)
+
+    ''' <summary>Set when the main window has finished starting.</summary>
+    Public loadingComplete As Boolean = False
+    ''' <summary>Set when the program is being closed.</summary>
+    Public завершитьРаботу As Boolean = False
+
+    Public Sub ЗаписатьТекстВФайл(текст As String, файл As String)
+        Throw New NotImplementedException()
+    End Sub
+
+    Public Sub РазместитьМоюФормуПоЦентруДругой(моя As Form, другая As Form, flag As Boolean)
+        Throw New NotImplementedException()
+    End Sub
+
+    Public Sub РазместитьДругуюФормуПоЦентруМоей(другая As Form, моя As Form)
+        Throw New NotImplementedException()
+    End Sub
+
+    Public Function ПолучитьКартинкуБлогера2020(код As Integer) As Bitmap
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function ПолучитьКартинкуБлогера2021(код As Integer) As Bitmap
+        Throw New NotImplementedException()
+    End Function
+
+    Public Function ПолучитьКартинкуБлогера2025(код As Integer) As Bitmap
+        Throw New NotImplementedException()
+    End Function
+End Module

@@ -1,0 +1,109 @@
+Imports System.IO
+
+''' <summary>
+''' The main window: opens a replay (the Open button, a file dropped on the window or a path on the
+''' command line), shows its summary and opens the program's other windows.
+''' </summary>
+Public Class frm_UI_Main
+
+    Public ReadOnly Property программаИмяВерсия As String
+        Get
+            Return My.Application.Info.Title & " " & My.Application.Info.Version.ToString(3)
+        End Get
+    End Property
+
+    Public ReadOnly Property программаИмяВерсияДата As String
+        Get
+            Return программаИмяВерсия & " (" & File.GetLastWriteTime(Application.ExecutablePath).ToString("dd.MM.yyyy") & ")"
+        End Get
+    End Property
+
+    Private Sub frm_UI_Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Text = программаИмяВерсияДата
+        Dim путьКРеплею As String = ""
+        For Each аргумент As String In My.Application.CommandLineArgs
+            If аргумент = "/dev" Then
+                GlobalPref.РежимРазработчикаВключен = True
+            ElseIf File.Exists(аргумент) Then
+                путьКРеплею = аргумент
+            End If
+        Next
+        Button_PacketsAnalyzer.Visible = GlobalPref.РежимРазработчикаВключен
+        If путьКРеплею <> "" Then ОткрытьРеплей(путьКРеплею)
+    End Sub
+
+    Private Sub frm_UI_Main_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        If Not IsUserGreetingDone() Then Frm_DEV_UserGreeting.Show(Me)
+        loadingComplete = True
+    End Sub
+
+    ''' <summary>
+    ''' Reads the replay for this window and shows what it holds.
+    ''' </summary>
+    Public Sub ОткрытьРеплей(путь As String)
+        ПрочитатьРеплей(путь, GlobalPref.ReadModes.ForUI)
+        ПоказатьРеплей()
+    End Sub
+
+    Private Sub ПоказатьРеплей()
+        TextBox_Summary.Text = ThisReplay.FileOnHdd.FileName & vbCrLf & ThisReplay.GetErrorsText()
+        Button_BattleResult.Enabled = ThisReplay.UI_Prefs.ПоказатьКнопкуДеталейБоя
+        Button_Play.Enabled = True
+        Button_PacketsAnalyzer.Enabled = ThisReplay.BinaryPart.IsProcessed
+    End Sub
+
+    Private Sub Button_Open_Click(sender As Object, e As EventArgs) Handles Button_Open.Click
+        If OpenFileDialog1.ShowDialog(Me) = DialogResult.OK Then ОткрытьРеплей(OpenFileDialog1.FileName)
+    End Sub
+
+    Private Sub frm_UI_Main_DragEnter(sender As Object, e As DragEventArgs) Handles MyBase.DragEnter
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Copy
+    End Sub
+
+    Private Sub frm_UI_Main_DragDrop(sender As Object, e As DragEventArgs) Handles MyBase.DragDrop
+        Dim файлы As String() = e.Data.GetData(DataFormats.FileDrop)
+        ОткрытьРеплей(файлы(0))
+    End Sub
+
+    Private Sub Button_BattleResult_Click(sender As Object, e As EventArgs) Handles Button_BattleResult.Click
+        frm_UI_BattleResult.Show()
+    End Sub
+
+    Private Sub Button_Play_Click(sender As Object, e As EventArgs) Handles Button_Play.Click
+        frm_UI_ClientSelector.Show()
+    End Sub
+
+    Private Sub Button_ClientPaths_Click(sender As Object, e As EventArgs) Handles Button_ClientPaths.Click
+        frm_UI_ClientPaths.Show()
+    End Sub
+
+    Private Sub Button_MyCollection_Click(sender As Object, e As EventArgs) Handles Button_MyCollection.Click
+        Hide()
+        Frm_ReplaysManager.Show()
+    End Sub
+
+    Private Sub Button_PacketsAnalyzer_Click(sender As Object, e As EventArgs) Handles Button_PacketsAnalyzer.Click
+        Frm_DEV_PacketsAnalyzer.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Colours the Play button by how well the found clients fit the replay.
+    ''' </summary>
+    Public Sub РаскраситьКнопку_Play()
+        Throw New NotImplementedException()
+    End Sub
+
+    ''' <summary>
+    ''' Starts the replay in the game client of that path.
+    ''' </summary>
+    Public Sub ВоспроизвестиРеплей_newUI(путьКлиента As String)
+        Throw New NotImplementedException()
+    End Sub
+
+    ''' <summary>
+    ''' The keys another window passes on: they switch to the previous or next replay of its folder.
+    ''' </summary>
+    Public Sub ГорячиеКлавишиДругихФорм(клавиша As KeyEventArgs, форма As Form)
+        Throw New NotImplementedException()
+    End Sub
+End Class
