@@ -251,7 +251,7 @@ Public Class Cls_WOT_клиент
                     If v1 = ver Then
                         Dim fi As New FileInfo(ff_3)
                         fi.LastWriteTime = New FileInfo(ff_2).LastWriteTime
-                        ЗаписатьТекстВФайл(lastUpdatesFileName, f4)
+                        ЗаписатьТекстВФайл(f4, lastUpdatesFileName)
                     End If
                     ' удаляем извлечённую копию
                     File.Delete(ff_2)

@@ -19,8 +19,11 @@ Public Module Mod_Глобальный
     ''' <summary>Set when the program is being closed.</summary>
     Public завершитьРаботу As Boolean = False
 
+    ''' <summary>
+    ''' Writes the text over the file, in the encoding the readers of these files use.
+    ''' </summary>
     Public Sub ЗаписатьТекстВФайл(текст As String, файл As String)
-        Throw New NotImplementedException()
+        IO.File.WriteAllText(файл, текст, System.Text.Encoding.Default)
     End Sub
 
     Public Sub РазместитьМоюФормуПоЦентруДругой(моя As Form, другая As Form, flag As Boolean)

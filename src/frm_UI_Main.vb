@@ -20,6 +20,8 @@ Public Class frm_UI_Main
 
     Private Sub frm_UI_Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Text = программаИмяВерсияДата
+        Directory.CreateDirectory(GlobalPref.PrefsPath)
+        Directory.CreateDirectory(GlobalPref.FontsPath)
         Dim путьКРеплею As String = ""
         For Each аргумент As String In My.Application.CommandLineArgs
             If аргумент = "/dev" Then
