@@ -130,10 +130,19 @@ Partial Module Mod_MyReplays
     End Function
 
     ''' <summary>
-    ''' Parses each JSON block into ReplayObjects.
+    ''' Parses each JSON block into ReplayObjects. A block that is an array (the results of a full
+    ''' replay) gives one object for each of its elements.
     ''' </summary>
     Private Sub РазобратьJson()
-        Throw New NotImplementedException()
+        Dim парсер As New Cls_JsonParserNMS
+        For Each текст As String In ThisReplay.JsonStrings
+            Dim объект As ДжейсонОбъект = парсер.ParseJsonString(текст)
+            If объект.ПеречисленияОбъектов.ContainsKey("") Then
+                ReplayObjects.AddRange(объект.ПеречисленияОбъектов("").Values)
+            Else
+                ReplayObjects.Add(объект)
+            End If
+        Next
     End Sub
 
     ''' <summary>

@@ -55,13 +55,14 @@ Public Class ReadReplayTests
 
     <Fact>
     Public Sub FullReplayWithoutBinaryPart()
-        Dim путь = ЗаписатьФайл("two_blocks.wotreplay", {"{}", "[{}, {}, {}]"}, Nothing)
+        Dim путь = ЗаписатьФайл("two_blocks.wotreplay", {"{}", "[{""common"": {}}, {}, {}]"}, Nothing)
 
         ПрочитатьРеплей(путь, GlobalPref.ReadModes.ForUI)
 
         Assert.True(ThisReplay.FileOnHdd.IsFullReplay)
         Assert.Equal(2, ThisReplay.FileOnHdd.BlocksLen.Count)
         Assert.True(ThisReplay.BinaryPart.NotExist)
+        Assert.Equal(4, ReplayObjects.Count)
     End Sub
 
 End Class
