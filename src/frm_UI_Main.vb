@@ -4,7 +4,7 @@ Imports System.IO
 ''' The main window: opens a replay (the Open button, a file dropped on the window or a path on the
 ''' command line), shows its summary and opens the program's other windows.
 ''' </summary>
-Public Class frm_UI_Main
+Partial Public Class frm_UI_Main
 
     Public ReadOnly Property программаИмяВерсия As String
         Get
@@ -86,20 +86,6 @@ Public Class frm_UI_Main
 
     Private Sub Button_PacketsAnalyzer_Click(sender As Object, e As EventArgs) Handles Button_PacketsAnalyzer.Click
         Frm_DEV_PacketsAnalyzer.Show()
-    End Sub
-
-    ''' <summary>
-    ''' Colours the Play button by how well the found clients fit the replay.
-    ''' </summary>
-    Public Sub РаскраситьКнопку_Play()
-        Throw New NotImplementedException()
-    End Sub
-
-    ''' <summary>
-    ''' Starts the replay in the game client of that path.
-    ''' </summary>
-    Public Sub ВоспроизвестиРеплей_newUI(путьКлиента As String)
-        Throw New NotImplementedException()
     End Sub
 
     ''' <summary>
