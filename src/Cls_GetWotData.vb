@@ -37,7 +37,7 @@ Public Class Cls_GetWotData
         End If
 
         Dim указательВерсийКлиента As New List(Of String)
-        указательВерсийКлиента.AddRange(container.указательВерсийКлиента)
+        указательВерсийКлиента.AddRange(ПолеТаблицы(container, "указательВерсийКлиента"))
 
         Dim номерСтроки As Integer
         номерСтроки = указательВерсийКлиента.IndexOf(clientVersionForPlay)
@@ -83,7 +83,7 @@ Public Class Cls_GetWotData
         End If
 
         Dim указательВерсийКлиента As New List(Of String)
-        указательВерсийКлиента.AddRange(container.указательВерсийКлиента)
+        указательВерсийКлиента.AddRange(ПолеТаблицы(container, "указательВерсийКлиента"))
 
         Dim номерСтроки As Integer
         номерСтроки = указательВерсийКлиента.IndexOf(clientVersionForPlay)
@@ -122,7 +122,7 @@ Public Class Cls_GetWotData
         End If
 
         Dim указательВерсийКлиента As New List(Of String)
-        указательВерсийКлиента.AddRange(container.указательВерсийКлиента)
+        указательВерсийКлиента.AddRange(ПолеТаблицы(container, "указательВерсийКлиента"))
 
         Dim номерСтроки As Integer
         номерСтроки = указательВерсийКлиента.IndexOf(clientVersion)
@@ -481,11 +481,11 @@ Public Class Cls_GetWotData
         ' Returns "noImage" when the code or the exact version string is absent, so callers build
         ' names like "vehicle_noImage.png".
         Dim res As String = "noImage", ккарты As Long, вверсии As Long
-        ккарты = Array.IndexOf(picts.указательКодов, код)
+        ккарты = Array.IndexOf(ПолеТаблицы(picts, "указательКодов"), код)
         If ккарты > -1 Then
-            вверсии = Array.IndexOf(picts.указательВерсийКлиента, версияКлиента)
+            вверсии = Array.IndexOf(ПолеТаблицы(picts, "указательВерсийКлиента"), версияКлиента)
             If ккарты > -1 And вверсии > -1 Then
-                Dim DataString() As String = Split(picts.матрицаУказателей(ккарты), "|")
+                Dim DataString() As String = Split(ПолеТаблицы(picts, "матрицаУказателей")(ккарты), "|")
                 If DataString(вверсии).Count > 0 Then
                     res = DataString(вверсии)
                 Else
@@ -506,13 +506,13 @@ Public Class Cls_GetWotData
     End Function
     Private Function ПолучитьКодИмениФайлаИзМатрицы_Long(код As String, версияКлиента As Long, picts As Object)
         Dim res As String = "noImage", ккарты As Long, вверсии As Long
-        ккарты = Array.IndexOf(picts.указательКодов, код)
+        ккарты = Array.IndexOf(ПолеТаблицы(picts, "указательКодов"), код)
         ' The version list here holds numbers in ConvertVerToUniversalLong form as strings, so the
         ' Long is compared via ToString.
         If ккарты > -1 Then
-            вверсии = Array.IndexOf(picts.указательВерсийКлиента, версияКлиента.ToString)
+            вверсии = Array.IndexOf(ПолеТаблицы(picts, "указательВерсийКлиента"), версияКлиента.ToString)
             If ккарты > -1 And вверсии > -1 Then
-                Dim DataString() As String = Split(picts.матрицаУказателей(ккарты), "|")
+                Dim DataString() As String = Split(ПолеТаблицы(picts, "матрицаУказателей")(ккарты), "|")
                 ' There is no fallback to later columns here, so an empty cell gives "noImage".
                 If DataString(вверсии).Count > 0 Then
                     res = DataString(вверсии)
@@ -524,12 +524,12 @@ Public Class Cls_GetWotData
 
     Private Function ПолучитьСтрокуОписанийИзМатрицы(код As String, версияКлиента As String, ByRef textKeys As Object, ByRef textStrings As Object) As String
         Dim ккарты As Integer, вверсии As Integer
-        ккарты = Array.IndexOf(textKeys.указательКодов, код)
-        вверсии = Array.IndexOf(textKeys.указательВерсийКлиента, версияКлиента)
+        ккарты = Array.IndexOf(ПолеТаблицы(textKeys, "указательКодов"), код)
+        вверсии = Array.IndexOf(ПолеТаблицы(textKeys, "указательВерсийКлиента"), версияКлиента)
         If ккарты = -1 Or вверсии = -1 Then Return "" 'текст не найден. Это ошибка WG
         ' The cell for this code and version holds a decimal index into массивОписаний of
         ' textStrings.
-        Dim DataString() As String = Split(textKeys.матрицаУказателей(ккарты), "|")
+        Dim DataString() As String = Split(ПолеТаблицы(textKeys, "матрицаУказателей")(ккарты), "|")
         Dim номерСтроки As String = DataString(вверсии)
         If Len(номерСтроки) = 0 Then Return "" 'отсутствует значение для ключа текста объекта в библиотеке
         Dim count As Integer = номерСтроки.Count - 1
@@ -539,7 +539,7 @@ Public Class Cls_GetWotData
         Next
         Dim ind As Integer = Convert.ToInt32(номерСтроки)
         Dim массивОписаний As New List(Of String)
-        массивОписаний.AddRange(textStrings.массивОписаний)
+        массивОписаний.AddRange(ПолеТаблицы(textStrings, "массивОписаний"))
         Dim res As String = ""
         ' An index past the end of the strings also gives an empty result.
         If ind < массивОписаний.Count Then
@@ -570,7 +570,7 @@ Public Class Cls_GetWotData
         End If
 
         Dim указательВерсийКлиента As New List(Of String)
-        указательВерсийКлиента.AddRange(container.указательВерсийКлиента)
+        указательВерсийКлиента.AddRange(ПолеТаблицы(container, "указательВерсийКлиента"))
 
         If указательВерсийКлиента.Contains(ver.ToString) = True Then Return ver
 
@@ -607,7 +607,7 @@ Public Class Cls_GetWotData
         End If
 
         Dim указательВерсийКлиента As New List(Of String)
-        указательВерсийКлиента.AddRange(container.указательВерсийКлиента)
+        указательВерсийКлиента.AddRange(ПолеТаблицы(container, "указательВерсийКлиента"))
 
         If указательВерсийКлиента.Contains(clientVersionForPlay) = True Then Return clientVersionForPlay
 

@@ -8,6 +8,7 @@ Public Module GlobalPref
     Public PrefsPath As String = Path.Combine(ProgramPath, "prefs")
     Public LibsPath As String = Path.Combine(ProgramPath, "libs")
     Public FontsPath As String = Path.Combine(ProgramPath, "fonts")
+    Public PicturesPath As String = Path.Combine(ProgramPath, "pictures")
     Public ФайлПутейкКлиентам As String = Path.Combine(PrefsPath, "clients_paths")
 
     ''' <summary>Turned on by the start switch /dev.</summary>

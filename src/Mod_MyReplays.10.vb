@@ -63,6 +63,7 @@ Partial Module Mod_MyReplays
             ВыполнитьШаг(NameOf(ПодробнаяТаблицаРезультатов_новый_UI), AddressOf ПодробнаяТаблицаРезультатов_новый_UI)
         End If
         If режимЧтения = GlobalPref.ReadModes.ForManager Then ВыполнитьШаг(NameOf(Enrich_FileNaming), AddressOf Enrich_FileNaming)
+        ВыполнитьШаг(NameOf(ЗаполнитьМиниРеплей), AddressOf ЗаполнитьМиниРеплей)
         ThisReplay.CorrectReplayFileExtention()
     End Sub
 

@@ -39,25 +39,25 @@ Partial Module Mod_MyReplays
                If ИмяПодразделаИзнечной(0) = "&" Then
                   ИмяПодразделаБезКоротышки = Mid(ИмяПодразделаИзнечной, 2)
                End If
-               Dim AchievNumber As Integer = Array.IndexOf(AchievCode.указательКодов, ИмяПодразделаБезКоротышки)
+               Dim AchievNumber As Integer = Array.IndexOf(ПолеТаблицы(AchievCode, "указательКодов"), ИмяПодразделаБезКоротышки)
                If AchievNumber = -1 Then
                   ' If the code is not in the key table, the same code with "Medal" appended is
                   ' tried. When that matches, both the picture code and the text code keep the
                   ' suffix.
-                  AchievNumber = Array.IndexOf(AchievCode.указательКодов, ИмяПодразделаБезКоротышки & "Medal")
+                  AchievNumber = Array.IndexOf(ПолеТаблицы(AchievCode, "указательКодов"), ИмяПодразделаБезКоротышки & "Medal")
                   If AchievNumber > -1 Then
                      ИмяПодразделаОригинал &= "Medal"
                      ИмяПодразделаБезКоротышки &= "Medal"
                   End If
                End If
                If AchievNumber = -1 Then Continue For
-               Dim Вкусности As String() = Split(AchievCode.матрицаУказателей(AchievNumber), "|")
-               Dim АчивкаДляВерсииКлиента As Integer = Array.IndexOf(AchievCode.указательВерсийКлиента, AchievCodeVersion)
+               Dim Вкусности As String() = Split(ПолеТаблицы(AchievCode, "матрицаУказателей")(AchievNumber), "|")
+               Dim АчивкаДляВерсииКлиента As Integer = Array.IndexOf(ПолеТаблицы(AchievCode, "указательВерсийКлиента"), AchievCodeVersion)
                ' A client version missing from the version list falls back to column 0.
                If АчивкаДляВерсииКлиента = -1 Then АчивкаДляВерсииКлиента = 0
                ' The entry is a "|" list of indexes into the text table, one per client version.
                Dim ИндексВерсии As Integer = Вкусности(АчивкаДляВерсииКлиента)
-               Dim ОписанияПоПорядку As String() = Split(AchievText.массивОписаний(ИндексВерсии), "|")
+               Dim ОписанияПоПорядку As String() = Split(ПолеТаблицы(AchievText, "массивОписаний")(ИндексВерсии), "|")
                Dim achiev As New Cls_WR_AchievementInfo
                ' Only a description with exactly ten fields makes an award. Any other count drops
                ' it.

@@ -26,13 +26,30 @@ Public Module Mod_Глобальный
         IO.File.WriteAllText(файл, текст, System.Text.Encoding.Default)
     End Sub
 
+    ''' <summary>
+    ''' Places my form so that its centre is the other form's centre. The flag is False at every
+    ''' caller and changes nothing.
+    ''' </summary>
     Public Sub РазместитьМоюФормуПоЦентруДругой(моя As Form, другая As Form, flag As Boolean)
-        Throw New NotImplementedException()
+        моя.StartPosition = FormStartPosition.Manual
+        моя.Location = New Point(другая.Left + (другая.Width - моя.Width) \ 2, другая.Top + (другая.Height - моя.Height) \ 2)
     End Sub
 
+    ''' <summary>
+    ''' Places the other form so that its centre is my form's centre.
+    ''' </summary>
     Public Sub РазместитьДругуюФормуПоЦентруМоей(другая As Form, моя As Form)
-        Throw New NotImplementedException()
+        РазместитьМоюФормуПоЦентруДругой(другая, моя, False)
     End Sub
+
+    ''' <summary>
+    ''' A lookup table's array field, read by its exact name. Mono's late binding finds no member
+    ''' whose name holds a capital Cyrillic letter, so the tables held in untyped variables are read
+    ''' through this.
+    ''' </summary>
+    Public Function ПолеТаблицы(таблица As Object, имя As String) As String()
+        Return таблица.GetType().GetField(имя).GetValue(таблица)
+    End Function
 
     Public Function ПолучитьКартинкуБлогера2020(код As Integer) As Bitmap
         Throw New NotImplementedException()

@@ -86,6 +86,7 @@ Partial Class frm_UI_Main
         Me.TextBox_Summary.Location = New System.Drawing.Point(12, 12)
         Me.TextBox_Summary.Size = New System.Drawing.Size(416, 306)
         Me.TextBox_Summary.Multiline = True
+        Me.TextBox_Summary.TabStop = False
         Me.TextBox_Summary.ReadOnly = True
         Me.TextBox_Summary.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.TextBox_Summary.Text = "Откройте реплей кнопкой «Открыть реплей...» или перетащите его файл в это окно."

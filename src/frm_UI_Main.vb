@@ -48,11 +48,32 @@ Partial Public Class frm_UI_Main
     End Sub
 
     Private Sub ПоказатьРеплей()
-        TextBox_Summary.Text = ThisReplay.FileOnHdd.FileName & vbCrLf & ThisReplay.GetErrorsText()
+        TextBox_Summary.Text = ThisReplay.FileOnHdd.FileName & vbCrLf & СводкаРеплея() & vbCrLf & ThisReplay.GetErrorsText()
         Button_BattleResult.Enabled = ThisReplay.UI_Prefs.ПоказатьКнопкуДеталейБоя
         Button_Play.Enabled = True
         Button_PacketsAnalyzer.Enabled = ThisReplay.BinaryPart.IsProcessed
     End Sub
+
+    ''' <summary>
+    ''' The replay's player, vehicle, map, mode, result, date and client version; empty when the
+    ''' replay could not be read that far.
+    ''' </summary>
+    Private Function СводкаРеплея() As String
+        If Not ThisReplay.Arena.Gamers.ContainsKey(ThisReplay.Author.BattleId) Then Return ""
+        Dim автор As Cls_WR_Gamer = ThisReplay.Arena.Gamers(ThisReplay.Author.BattleId)
+        Dim машина As Cls_WR_VehiclePreferences = автор.Vehicles(автор.GetVehiclesFirstKey()).Prefs
+        Dim сводка As New Text.StringBuilder
+        сводка.AppendLine("Игрок: " & автор.Name & If(автор.ClanAbbrev <> "", " [" & автор.ClanAbbrev & "]", ""))
+        сводка.AppendLine("Машина: " & If(машина.Машина <> "", машина.Машина, автор.VehicleType))
+        сводка.AppendLine("Карта: " & If(ThisReplay.Arena.MapPrefs.РусскоеИмяКарты <> "", ThisReplay.Arena.MapPrefs.РусскоеИмяКарты, ThisReplay.CommonTags("mapDisplayName")))
+        сводка.AppendLine("Режим: " & ThisReplay.Arena.RollPrefs.ВидБоя)
+        If ThisReplay.RollResult.TeamsResult.ContainsKey(ThisReplay.Author.Team) Then
+            сводка.AppendLine("Результат: " & ThisReplay.RollResult.TeamsResult(ThisReplay.Author.Team).РезультатБоя & " - " & ThisReplay.RollResult.TeamsResult(ThisReplay.Author.Team).РезультатБояРасширенно)
+        End If
+        сводка.AppendLine("Дата: " & ThisReplay.Arena.RollDate.ДатаТекстом())
+        сводка.AppendLine("Версия клиента: " & ThisReplay.ClientVersion.GameName & " " & ThisReplay.ClientVersion.Basic)
+        Return сводка.ToString()
+    End Function
 
     Private Sub Button_Open_Click(sender As Object, e As EventArgs) Handles Button_Open.Click
         If OpenFileDialog1.ShowDialog(Me) = DialogResult.OK Then ОткрытьРеплей(OpenFileDialog1.FileName)

@@ -1,5 +1,8 @@
 Imports System.Reflection
 
+' The windows of the tests share Mono's one WinForms thread state, so the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The program's start: My.Application creates the main window, which takes its title and, while
 ''' the greeting is not done, shows the greeting window.
