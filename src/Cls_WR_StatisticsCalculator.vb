@@ -4,10 +4,10 @@ Public Class Cls_WR_StatisticsCalculator
     ReadOnly MyWgAppID As String = "YOUR_WG_APPLICATION_ID"
     ReadOnly MyLestaAppID As String = "YOUR_LESTA_APPLICATION_ID"
     ReadOnly НачалоСсылки As String = "https://api.worldoftanks."
-    ReadOnly Домен_RU As String = "https://api.tanki.su"
-    ReadOnly Домен_EU As String = НачалоСсылки & "eu"
-    ReadOnly Домен_NA As String = НачалоСсылки & "com"
-    ReadOnly Домен_ASIA As String = НачалоСсылки & "asia"
+    ReadOnly Домен_RU As String = If(My.Settings.sStatisticsHost = "", "https://api.tanki.su", My.Settings.sStatisticsHost)
+    ReadOnly Домен_EU As String = If(My.Settings.sStatisticsHost = "", НачалоСсылки & "eu", My.Settings.sStatisticsHost)
+    ReadOnly Домен_NA As String = If(My.Settings.sStatisticsHost = "", НачалоСсылки & "com", My.Settings.sStatisticsHost)
+    ReadOnly Домен_ASIA As String = If(My.Settings.sStatisticsHost = "", НачалоСсылки & "asia", My.Settings.sStatisticsHost)
     ''' <summary>
     ''' Account requests for EU, NA and Asia use the WG application ID. The Lesta strings below are
     ''' used only for the RU domain.

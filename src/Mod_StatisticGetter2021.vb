@@ -47,9 +47,18 @@ Module Mod_StatisticGetter2021
     Public Property ПриостановитьСкачиваниеСтатистики As Boolean = False
     Public ОдновременноСкачиваетсяСтата As Integer = 0
     Dim ТаймерСтатистики As New Timer
+    Dim ТаймерСтатистикиПодключён As Boolean = False
+    ''' <summary>
+    ''' Called by the battle-result window each time it opens: the handler is joined once, and the
+    ''' timer is started anew on the calling UI thread, whose message loop runs its ticks.
+    ''' </summary>
     Public Sub ЗапуститьТаймерСтатистики()
-        AddHandler ТаймерСтатистики.Tick, AddressOf ТаймерСтатистики_Tick
+        If Not ТаймерСтатистикиПодключён Then
+            AddHandler ТаймерСтатистики.Tick, AddressOf ТаймерСтатистики_Tick
+            ТаймерСтатистикиПодключён = True
+        End If
         ТаймерСтатистики.Interval = 30
+        ТаймерСтатистики.Stop()
         ТаймерСтатистики.Start()
     End Sub
 

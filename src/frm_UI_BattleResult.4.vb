@@ -203,6 +203,7 @@ Partial Public Class frm_UI_BattleResult
         СоздатьДизайнФормы()
         НарисоватьКартинкуНадТаблицами()
         Запустить_ПолучениеРезультатовИгрокаДляВсехУчастниковКатки()
+        ЗапуститьТаймерСтатистики()
         ' The timer is started only after the background request for all participants has been
         ' launched.
         Timer_СтатистикиВсехИгроков.Start()

@@ -126,6 +126,15 @@ Namespace My
                 Me("bAutoProxy") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public ReadOnly Property sStatisticsHost() As String
+            Get
+                Return CType(Me("sStatisticsHost"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
