@@ -108,11 +108,4 @@ Partial Public Class frm_UI_Main
     Private Sub Button_PacketsAnalyzer_Click(sender As Object, e As EventArgs) Handles Button_PacketsAnalyzer.Click
         Frm_DEV_PacketsAnalyzer.Show()
     End Sub
-
-    ''' <summary>
-    ''' The keys another window passes on: they switch to the previous or next replay of its folder.
-    ''' </summary>
-    Public Sub ГорячиеКлавишиДругихФорм(клавиша As KeyEventArgs, форма As Form)
-        Throw New NotImplementedException()
-    End Sub
 End Class
