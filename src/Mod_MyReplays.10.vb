@@ -58,6 +58,10 @@ Partial Module Mod_MyReplays
         End If
         ВыполнитьШаг(NameOf(Enrich_MapPrefs), AddressOf Enrich_MapPrefs)
         ВыполнитьШаг(NameOf(Enrich_UI_Prefs), AddressOf Enrich_UI_Prefs)
+        If ThisReplay.BinaryPart.Exist() AndAlso ВыполнитьШаг(NameOf(DecryptBinaryDataBlock), AddressOf DecryptBinaryDataBlock) Then
+            ВыполнитьШаг(NameOf(DecodeFirstPacket), AddressOf DecodeFirstPacket)
+            ВыполнитьШаг(NameOf(ДекодироватьБинарнуюЧасть), AddressOf ДекодироватьБинарнуюЧасть)
+        End If
         ВыполнитьШаг(NameOf(Enrich_Sorting), AddressOf Enrich_Sorting)
         If ThisReplay.FileOnHdd.IsFullReplay Then
             ВыполнитьШаг(NameOf(ПодробнаяТаблицаРезультатов_новый_UI), AddressOf ПодробнаяТаблицаРезультатов_новый_UI)
@@ -75,7 +79,7 @@ Partial Module Mod_MyReplays
             шаг()
             Return True
         Catch ex As Exception
-            ThisReplay.AddError(имяШага, ex.Message)
+            ThisReplay.AddError(имяШага, If(ex.InnerException, ex).Message)
             Return False
         End Try
     End Function

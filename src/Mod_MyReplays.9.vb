@@ -7,11 +7,12 @@ Imports System.Management
 
 Partial Module Mod_MyReplays
 
-    Private ReadOnly decryptKey() As Byte
-    Private letters() As String
-    Private keys() As String
-    Private ReadOnly началоЧата As String
-    Private ReadOnly конецЧата As String
+    Private ReadOnly decryptKey() As Byte = {&HDE, &H72, &HBE, &HA0, &HDE, &H4, &HBE, &HB1, &HDE, &HFE, &HBE, &HEF, &HDE, &HAD, &HBE, &HEF}
+    ' The two-byte UTF-8 letters that IntToString meets: key "lead_next" (e.g. "208_144") and its letter ("А").
+    Private letters() As String = (From первый In {194, 195, 197, 208, 209} From второй In Enumerable.Range(128, 64) Select Encoding.UTF8.GetString({CByte(первый), CByte(второй)})).ToArray()
+    Private keys() As String = (From первый In {194, 195, 197, 208, 209} From второй In Enumerable.Range(128, 64) Select первый & "_" & второй).ToArray()
+    Private ReadOnly началоЧата As String = "<!DOCTYPE html><html><head><meta charset=""utf-8""></head><body>"
+    Private ReadOnly конецЧата As String = "</body></html>"
 
 #Region "РАСПАКОВЫВАЕМ БИНАРНИК"
 
@@ -162,7 +163,7 @@ Partial Module Mod_MyReplays
                 Dim st2 = "<font color="
                 Dim fin2 = "</font>"
                 Dim mc_x As New Cls_SearchWithRegex
-                myMatches.AddRange(mc_x.ПолучитьВсеСовпадения(msg2, st2, fin2, "(.*?)"))
+                myMatches.AddRange(mc_x.ПолучитьВсеСовпадения(msg2, st2, fin2, "[^>]*>(.*?)"))
 
                 msg2 = ""
                 If myMatches.Count > 0 Then
@@ -235,11 +236,11 @@ Partial Module Mod_MyReplays
 
     Public Sub НайтиКлиентыИгры()
         Select Case GlobalPref.РаботаСКлиентами2022
-            Case 0
+            Case False
                 Dim новыйcls_ВоспроизвестиРеплей As New cls_ВоспроизвестиРеплей
                 новыйcls_ВоспроизвестиРеплей.НайтиВсехКлиентов()
                 новыйcls_ВоспроизвестиРеплей.НайтиКлиентаДляРеплея()
-            Case 1
+            Case True
                 Dim ВоспроизвестиРеплей_2022 As New Cls_WorkWithClients
                 ВоспроизвестиРеплей_2022.SearchAllMyClients()
                 ПодобратьКлиентыПодЭтотРеплей()

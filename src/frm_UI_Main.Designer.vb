@@ -25,6 +25,8 @@ Partial Class frm_UI_Main
         Me.Button_ClientPaths = New System.Windows.Forms.Button()
         Me.Button_MyCollection = New System.Windows.Forms.Button()
         Me.Button_PacketsAnalyzer = New System.Windows.Forms.Button()
+        Me.Button_Chat = New System.Windows.Forms.Button()
+        Me.Button_Routes = New System.Windows.Forms.Button()
         Me.TextBox_Summary = New System.Windows.Forms.TextBox()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.SuspendLayout()
@@ -81,6 +83,24 @@ Partial Class frm_UI_Main
         Me.Button_PacketsAnalyzer.Enabled = False
         Me.Button_PacketsAnalyzer.Name = "Button_PacketsAnalyzer"
         '
+        'Button_Chat
+        '
+        Me.Button_Chat.Location = New System.Drawing.Point(440, 264)
+        Me.Button_Chat.Size = New System.Drawing.Size(72, 30)
+        Me.Button_Chat.Text = "Чат"
+        Me.Button_Chat.UseVisualStyleBackColor = True
+        Me.Button_Chat.Enabled = False
+        Me.Button_Chat.Name = "Button_Chat"
+        '
+        'Button_Routes
+        '
+        Me.Button_Routes.Location = New System.Drawing.Point(516, 264)
+        Me.Button_Routes.Size = New System.Drawing.Size(72, 30)
+        Me.Button_Routes.Text = "Маршруты"
+        Me.Button_Routes.UseVisualStyleBackColor = True
+        Me.Button_Routes.Enabled = False
+        Me.Button_Routes.Name = "Button_Routes"
+        '
         'TextBox_Summary
         '
         Me.TextBox_Summary.Location = New System.Drawing.Point(12, 12)
@@ -102,6 +122,8 @@ Partial Class frm_UI_Main
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(600, 330)
         Me.Controls.Add(Me.TextBox_Summary)
+        Me.Controls.Add(Me.Button_Routes)
+        Me.Controls.Add(Me.Button_Chat)
         Me.Controls.Add(Me.Button_PacketsAnalyzer)
         Me.Controls.Add(Me.Button_MyCollection)
         Me.Controls.Add(Me.Button_ClientPaths)
@@ -125,6 +147,8 @@ Partial Class frm_UI_Main
     Friend WithEvents Button_ClientPaths As Button
     Friend WithEvents Button_MyCollection As Button
     Friend WithEvents Button_PacketsAnalyzer As Button
+    Friend WithEvents Button_Chat As Button
+    Friend WithEvents Button_Routes As Button
     Friend WithEvents TextBox_Summary As TextBox
     Friend WithEvents OpenFileDialog1 As OpenFileDialog
 End Class

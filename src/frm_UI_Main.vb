@@ -52,6 +52,8 @@ Partial Public Class frm_UI_Main
         Button_BattleResult.Enabled = ThisReplay.UI_Prefs.ПоказатьКнопкуДеталейБоя
         Button_Play.Enabled = True
         Button_PacketsAnalyzer.Enabled = ThisReplay.BinaryPart.IsProcessed
+        Button_Chat.Enabled = ThisReplay.BinaryPart.ChatContent <> ""
+        Button_Routes.Enabled = ThisReplay.Arena.MapPrefs.СлойМаршрутовДляГлавнойФормы IsNot Nothing
     End Sub
 
     ''' <summary>
@@ -103,6 +105,14 @@ Partial Public Class frm_UI_Main
     Private Sub Button_MyCollection_Click(sender As Object, e As EventArgs) Handles Button_MyCollection.Click
         Hide()
         Frm_ReplaysManager.Show()
+    End Sub
+
+    Private Sub Button_Chat_Click(sender As Object, e As EventArgs) Handles Button_Chat.Click
+        Frm_UI_Chat.Показать()
+    End Sub
+
+    Private Sub Button_Routes_Click(sender As Object, e As EventArgs) Handles Button_Routes.Click
+        Frm_UI_Routes.Показать()
     End Sub
 
     Private Sub Button_PacketsAnalyzer_Click(sender As Object, e As EventArgs) Handles Button_PacketsAnalyzer.Click

@@ -1,0 +1,16 @@
+''' <summary>
+''' The routes of the replay's battle: the layer MapPrefs.СлойМаршрутовДляГлавнойФормы over the
+''' map's background.
+''' </summary>
+Public Class Frm_UI_Routes
+
+    ''' <summary>
+    ''' Shows the routes layer of ThisReplay.
+    ''' </summary>
+    Public Sub Показать()
+        PictureBox_Routes.Image = ThisReplay.Arena.MapPrefs.СлойМаршрутовДляГлавнойФормы
+        Show()
+        Activate()
+    End Sub
+
+End Class
