@@ -140,7 +140,9 @@ Public Class frm_UI_ClientPaths
     End Sub
 
     Sub ЗагрузитьПутиИзФайла()
-        DataGridView1.Rows.Clear()
+        ' Mono raises RowsRemoved (which saves the list) even when an empty grid is cleared, so the
+        ' list file would be emptied before it is read; .NET raises nothing for an empty grid.
+        If DataGridView1.RowCount > 0 Then DataGridView1.Rows.Clear()
         Dim strpath As String = ""
         If System.IO.File.Exists(ФайлПутейкКлиентам) Then
             strpath = System.IO.File.ReadAllText(ФайлПутейкКлиентам, System.Text.Encoding.Default)
@@ -441,6 +443,9 @@ LabelTreeNodeAdd:
     ''' Any row removal, including the user deleting a row, saves the list and rebuilds the tree.
     ''' </summary>
     Private Sub DataGridView1_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
+        ' Mono's grid also removes its rows while the closed window is disposed, after FormClosing
+        ' has saved the list; saving then would empty the list file.
+        If Disposing Then Exit Sub
         CохранитьПутивФайл()
         НайтиКлиентыИгры()
         ПостроитьДрево()

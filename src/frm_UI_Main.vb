@@ -51,6 +51,7 @@ Partial Public Class frm_UI_Main
         TextBox_Summary.Text = ThisReplay.FileOnHdd.FileName & vbCrLf & СводкаРеплея() & vbCrLf & ThisReplay.GetErrorsText()
         Button_BattleResult.Enabled = ThisReplay.UI_Prefs.ПоказатьКнопкуДеталейБоя
         Button_Play.Enabled = True
+        НайтиКлиентыИгры()
         Button_PacketsAnalyzer.Enabled = ThisReplay.BinaryPart.IsProcessed
         Button_Chat.Enabled = ThisReplay.BinaryPart.ChatContent <> ""
         Button_Routes.Enabled = ThisReplay.Arena.MapPrefs.СлойМаршрутовДляГлавнойФормы IsNot Nothing
@@ -95,7 +96,7 @@ Partial Public Class frm_UI_Main
     End Sub
 
     Private Sub Button_Play_Click(sender As Object, e As EventArgs) Handles Button_Play.Click
-        frm_UI_ClientSelector.Show()
+        ВыбратьКлиентИВоспроизвести()
     End Sub
 
     Private Sub Button_ClientPaths_Click(sender As Object, e As EventArgs) Handles Button_ClientPaths.Click
