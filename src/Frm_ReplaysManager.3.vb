@@ -65,15 +65,10 @@ Partial Public Class Frm_ReplaysManager
         End If
     End Sub
     Public Sub ЗагрузитьКурсорОтмены()
-        Dim Cursor_TempPath = Path.Combine(FontsPath, "Cancel.cur")
-        ' A Cancel.cur already at this path is used as it is; otherwise the embedded resource is
-        ' written there.
-        If Not File.Exists(Cursor_TempPath) Then File.WriteAllBytes(Cursor_TempPath, My.Resources.cancel_cur)
-        ' LoadCursorFromFile takes a file path, not bytes, so the cursor must exist on disk while
-        ' it is loaded.
-        Cancel_cur = New Cursor(LoadCursorFromFile(Cursor_TempPath))
-        ' The file is removed once the handle is loaded; the Cursor keeps the handle.
-        File.Delete(Cursor_TempPath)
+        ' Mono has no user32, so the cursor is read from the resource bytes; the empty placeholder
+        ' gives the default cursor.
+        Dim байты As Byte() = My.Resources.cancel_cur
+        Cancel_cur = If(байты.Length > 0, New Cursor(New MemoryStream(байты)), Cursors.Default)
     End Sub
 
     Private Sub Frm_ReplaysManager_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -142,7 +142,7 @@ Partial Public Class Frm_ReplaysManager
 
     ''' <summary>
     ''' The index entry and the table row are removed even when the file is already gone from disk.
-    ''' NeedSaveData is set only if the index actually held the key.
+    ''' NeedSaveFiles is set only if the index actually held the key.
     ''' </summary>
     Public Sub DeleteFromProgram(ByVal fileName As String)
 
@@ -154,7 +154,7 @@ Partial Public Class Frm_ReplaysManager
         'удаляю из коллекции реплеев
         If MiniReplay_Files.ContainsKey(fileName) Then
             MiniReplay_Files.Remove(fileName)
-            NeedSaveData = True
+            NeedSaveFiles = True
         End If
 
         ' Rows.Find needs a primary key on the path column. When nothing is found, findRow is

@@ -68,13 +68,11 @@ Partial Public Class Frm_ReplaysManager
 
 #Region "Для прогрессбара на таскбаре"
 	''' <summary>
-	''' Binds GetTickCount64, which counts milliseconds since system start in 64 bits. Unlike the
-	''' 32-bit GetTickCount, it does not wrap after about 49.7 days. The unsigned result is read as
-	''' a signed Long, and the sign bit would only be reached after about 292 million years of
-	''' uptime.
+	''' Milliseconds of a monotonic clock, from Stopwatch, which Mono runs (kernel32's
+	''' GetTickCount64 is not there). Only differences of two readings mean anything.
 	''' </summary>
-	<DllImport("kernel32", EntryPoint:="GetTickCount64", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
 	Public Shared Function GetTickCount() As Long
+        Return Stopwatch.GetTimestamp() \ (Stopwatch.Frequency \ 1000)
     End Function
 
 #End Region
