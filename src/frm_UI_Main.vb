@@ -50,7 +50,7 @@ Partial Public Class frm_UI_Main
     Private Sub ПоказатьРеплей()
         TextBox_Summary.Text = ThisReplay.FileOnHdd.FileName & vbCrLf & СводкаРеплея() & vbCrLf & ThisReplay.GetErrorsText()
         Button_BattleResult.Enabled = ThisReplay.UI_Prefs.ПоказатьКнопкуДеталейБоя
-        Button_Play.Enabled = True
+        Button_Play.Enabled = ThisReplay.FileOnHdd.ThisIsReplay
         НайтиКлиентыИгры()
         Button_PacketsAnalyzer.Enabled = ThisReplay.BinaryPart.IsProcessed
         Button_Chat.Enabled = ThisReplay.BinaryPart.ChatContent <> ""
