@@ -34,7 +34,10 @@ Public Class Cls_ReplayPacketsCollection
     Public Property StartBattleCorrector As Single
 
     Public Property AuthorId As Integer
-    Public Property SuperID As Integer
+    ''' <summary>
+    ''' A fixed id that is no player's battle id.
+    ''' </summary>
+    Public Property SuperID As Integer = Integer.MaxValue
 
     ''' <summary>
     ''' Player id → numbers of the packets that hold that id.
@@ -51,28 +54,102 @@ Public Class Cls_ReplayPacketsCollection
     ''' </summary>
     Public Property Gamers_ComboBox As New Dictionary(Of String, Integer)
 
+    ''' <summary>
+    ''' Takes the replay's packets and counts them by type and length. A type of -1 is kept as 255,
+    ''' as the filters and the type combo show it.
+    ''' </summary>
     Public Sub AddPackets(packets As List(Of Byte()))
-        Throw New NotImplementedException()
+        MyPackets = packets
+        AllPacketsCount = packets.Count
+        PacketsTypeLenDict.Clear()
+        For Each packet In packets
+            Dim packetType As Integer = ТипПакета(packet)
+            Dim packetLen As Integer = packet.Length - 8
+            If Not PacketsTypeLenDict.ContainsKey(packetType) Then PacketsTypeLenDict.Add(packetType, New Dictionary(Of Integer, Integer))
+            If PacketsTypeLenDict(packetType).ContainsKey(packetLen) Then
+                PacketsTypeLenDict(packetType)(packetLen) += 1
+            Else
+                PacketsTypeLenDict(packetType).Add(packetLen, 1)
+            End If
+        Next
+        Dim types As New List(Of Integer)(PacketsTypeLenDict.Keys)
+        types.Sort()
+        Dim items As New List(Of String) From {"----"}
+        For Each packetType In types
+            items.Add(packetType.ToString())
+        Next
+        TypesForComboBox = items.ToArray()
+        ' Battle second 0 is the time of the first packet.
+        StartBattleCorrector = If(AllPacketsCount > 0, BitConverter.ToSingle(packets(0), 4), 0)
     End Sub
 
+    ''' <summary>
+    ''' Makes packet packetNum the Loaded_Packet and finds the players whose battle id stands in it
+    ''' as an Int32 at any offset from 1 on, as the player indexing finds them.
+    ''' </summary>
     Public Sub ЗагрузитьПакет(packetNum As Integer)
-        Throw New NotImplementedException()
+        Dim packet As Byte() = MyPackets(packetNum)
+        Dim loaded As New LoadedPacket With {
+            .Numer = packetNum,
+            .CurrentPacket = packet,
+            .CurrentPacketLen = packet.Length,
+            .Type = ТипПакета(packet)}
+        For Each battleId As String In ThisReplay.Arena.Gamers.Keys
+            Dim id As Integer
+            If Not Integer.TryParse(battleId, id) Then Continue For
+            For pos = 1 To packet.Length - 4
+                If BitConverter.ToInt32(packet, pos) = id Then
+                    loaded.ИгрокиВПакете.Add(id)
+                    Exit For
+                End If
+            Next
+        Next
+        Loaded_Packet = loaded
     End Sub
 
+    ''' <summary>
+    ''' Forgets the loaded packet (Numer -1), so a forward search from it starts at packet 0.
+    ''' </summary>
     Public Sub Loaded_Packet_Reset()
-        Throw New NotImplementedException()
+        Loaded_Packet = New LoadedPacket
     End Sub
 
     Public Function GetGroupBoxTitle() As String
-        Throw New NotImplementedException()
+        Return $"Пакет № {Loaded_Packet.Numer} из {AllPacketsCount}"
     End Function
 
+    ''' <summary>
+    ''' Type-length (full length), e.g. "8-100 (108)".
+    ''' </summary>
     Public Function GetTitle() As String
-        Throw New NotImplementedException()
+        Return $"{Loaded_Packet.Type}-{Loaded_Packet.CurrentPacketLen - 8} ({Loaded_Packet.CurrentPacketLen})"
     End Function
 
+    ''' <summary>
+    ''' The packet's time and the library's description of its type: the sample of its length, else
+    ''' the sample for any length, that fits the replay's client version.
+    ''' </summary>
     Public Function GetDescription() As String
-        Throw New NotImplementedException()
+        Dim packetTime As Single = BitConverter.ToSingle(Loaded_Packet.CurrentPacket, 4)
+        Dim description As String = $"Время: {packetTime} сек. (секунда боя {packetTime - StartBattleCorrector}){vbNewLine}{vbNewLine}"
+        Dim sample As Cls_PacketTypeSample = НайтиОбразец(Loaded_Packet.Type, Loaded_Packet.CurrentPacketLen - 8)
+        If sample Is Nothing Then Return description & "Тип пакета не описан"
+        Return description & sample.Title & vbNewLine & sample.ПолучитьОписание()
+    End Function
+
+    Private Function НайтиОбразец(packetType As Integer, packetLen As Integer) As Cls_PacketTypeSample
+        If PacketTypesLibrary Is Nothing OrElse Not PacketTypesLibrary.ContainsKey(packetType) Then Return Nothing
+        For Each wantedLen In {packetLen, -1}
+            For Each sample In PacketTypesLibrary(packetType).Values
+                If sample.PacketLen = wantedLen AndAlso sample.ПодходитПоВерсии(ThisReplay.ClientVersion.LongDigits) Then Return sample
+            Next
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function ТипПакета(packet As Byte()) As Integer
+        Dim packetType As Integer = BitConverter.ToInt32(packet, 0)
+        Return If(packetType = -1, 255, packetType)
     End Function
 
     ''' <summary>
@@ -83,15 +160,15 @@ Public Class Cls_ReplayPacketsCollection
         ''' <summary>
         ''' The whole stored packet, header included.
         ''' </summary>
-        Public Property CurrentPacket As Byte()
+        Public Property CurrentPacket As Byte() = {}
         ''' <summary>
         ''' Full byte count, header included; callers subtract 8.
         ''' </summary>
         Public Property CurrentPacketLen As Integer
         ''' <summary>
-        ''' Index of the packet in MyPackets.
+        ''' Index of the packet in MyPackets; -1 while none is loaded.
         ''' </summary>
-        Public Property Numer As Integer
+        Public Property Numer As Integer = -1
         ''' <summary>
         ''' Battle ids of the players found in the packet.
         ''' </summary>

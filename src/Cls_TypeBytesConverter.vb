@@ -48,4 +48,8 @@ Public Class Cls_TypeBytesConverter
         Return BitConverter.GetBytes(value)
     End Function
 
+    Public Function FromUInt64ToBytesArray(value As UInt64) As Byte()
+        Return BitConverter.GetBytes(value)
+    End Function
+
 End Class

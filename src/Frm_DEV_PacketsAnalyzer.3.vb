@@ -218,46 +218,18 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
         Dim NextPacketNotFound = True
         '------  Начало определение поиска по игроку. Если поиск по игроку отключен (CheckBox), то сразу к след этапу Подстановка NextPacket------------------------
         If CheckBox_GamerSearchOn.Checked Then
-            '---------------- Начало построения списка PacketsList по игроку -------------
-            If RB_ReplayAuthor.Checked Then
-                PacketsList.AddRange(RePaColl.PacketsLists_ByGamers(RePaColl.AuthorId))
-            ElseIf RB_SuperID.Checked Then
-                PacketsList.AddRange(RePaColl.PacketsLists_ByGamers(RePaColl.SuperID))
-            ElseIf RB_AnyGamer.Checked Then
-                PacketsList.AddRange(RePaColl.PacketsList_GamersOnly)
-            ElseIf RB_ExcludeGamers.Checked Then
-                PacketsList.AddRange(RePaColl.PacketsList_NotGamers)
-            ElseIf RB_ThisGamer.Checked Then
-                PacketsList.AddRange(RePaColl.PacketsLists_ByGamers(RePaColl.Gamers_ComboBox(ComboBox_Gamer.Text)))
-            End If
-            '---------------- Конец построения списка PacketsList по игроку -------------
+            PacketsList.AddRange(ПакетыФильтраИгроков())
             If PacketsList.Count = 0 Then
                 MsgBox("Список фильтра пуст")
                 Return -1
             End If
 
-            'Найти NextPacket
-            If Not PacketsList.Contains(PkNum) Then
-                Dim Kolvo = RePaColl.AllPacketsCount
-                Dim NextPacketFound As Boolean
-                While Not NextPacketFound
-                    If вперед Then
-                        PkNum += 1
-                        If PkNum > Kolvo Then PkNum = 0
-                    Else
-                        PkNum -= 1
-                        If PkNum = -1 Then PkNum = Kolvo
-                    End If
-                    If PacketsList.Contains(PkNum) Then NextPacketFound = True
-                End While
-            End If
-
             Select Case вперед
                 Case False
-                    ' IndexOf minus one is the list position just before the start; num walks it
-                    ' down to 0. At position 0 the index is -1, the loop does not run and nothing
-                    ' is found.
-                    Dim Index As Integer = PacketsList.IndexOf(PkNum) - 1
+                    ' The list is in packet order. Index is the last listed packet before the
+                    ' start, whether or not the start itself is listed; num walks it down to 0.
+                    ' With none before, the index is -1, the loop does not run and nothing is found.
+                    Dim Index As Integer = PacketsList.FindLastIndex(Function(n) n < PkNum)
                     For i = 0 To Index
                         Dim num = Index - i
                         Dim test = PacketsList(num)
@@ -269,7 +241,8 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                         End If
                     Next
                 Case doit
-                    Dim Index As Integer = PacketsList.IndexOf(PkNum) + 1
+                    Dim Index As Integer = PacketsList.FindIndex(Function(n) n > PkNum)
+                    If Index = -1 Then Index = PacketsList.Count
                     For i = Index To PacketsList.Count - 1
                         Dim test = PacketsList(i)
                         Dim Pack() As Byte = RePaColl.MyPackets(test)

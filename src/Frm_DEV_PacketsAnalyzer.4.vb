@@ -307,7 +307,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
 #Region "ПОИСК ПОДХОДЯЩЕГО ПАКЕТА"
     Public Function ПолучитьНомерПакетаПоСекунде(секунда As Integer) As Integer
         Dim ЧислоПакетов = RePaColl.AllPacketsCount
-        For x = 0 To ЧислоПакетов
+        For x = 0 To ЧислоПакетов - 1
             Dim cfg = ПолучитьИнфоЗаданногоПакета(x)
             ' The battle second is the packet time minus StartBattleCorrector. For example, with a
             ' corrector of 30.5, asking for second 10 returns the first packet with Time of 40.5

@@ -23,12 +23,11 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
             SubTypesList.Sort()
             For Each SubType As Integer In SubTypesList
                 Dim NameInfo As String = $"{PacketType}-{SubType}"
-                ' Space throws on a negative count, so a name longer than 7 characters or a count
-                ' longer than 6 fails here. Type 5, length 12, count 340 gives "     5-12   :  340
-                ' :".
-                NameInfo &= Space(7 - NameInfo.Count)
+                ' A name longer than 7 characters or a count longer than 6 gets no padding. Type 5,
+                ' length 12, count 340 gives "     5-12   :  340   :".
+                NameInfo &= Space(Math.Max(0, 7 - NameInfo.Count))
                 Dim CountInfo As String = RePaColl.PacketsTypeLenDict(PacketType)(SubType)
-                CountInfo &= Space(6 - CountInfo.Count)
+                CountInfo &= Space(Math.Max(0, 6 - CountInfo.Count))
                 Dim Info As String = $"     {NameInfo}:  {CountInfo}:"
                 ' The title comes first from the sample whose PacketLen equals this length. If
                 ' none matches, a sample with PacketLen -1 is the fallback for the whole type. If

@@ -17,7 +17,7 @@ Public Class BinaryPartTests
     Private Const Сообщение As String = "<font color='#FFC697'>player_one (T-34)&nbsp;:&nbsp;</font><font color='#FFFFFF'>Привет, команда!</font>"
 
     ''' <summary>Int32, Single, Byte, text (UTF-8) and byte arrays, one after another.</summary>
-    Private Shared Function Байты(ParamArray части As Object()) As Byte()
+    Friend Shared Function Байты(ParamArray части As Object()) As Byte()
         Using поток As New MemoryStream, запись As New BinaryWriter(поток)
             For Each часть In части
                 If TypeOf часть Is String Then
@@ -54,9 +54,9 @@ Public Class BinaryPartTests
         Пакет(TypePacketID.ChatMessage, Байты(1001, Сообщение, CByte(0)))}
 
     ''' <summary>The encrypted binary part of these packets.</summary>
-    Private Shared Function ЗашифроватьПакеты() As Byte()
+    Friend Shared Function ЗашифроватьПакеты(Optional список As Byte()() = Nothing) As Byte()
         Dim поток As New List(Of Byte)
-        For Each п In Пакеты
+        For Each п In If(список, Пакеты)
             поток.AddRange(Байты(п.Length - 8))
             поток.AddRange(п)
         Next
