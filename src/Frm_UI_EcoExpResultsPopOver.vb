@@ -11,5 +11,6 @@ Public Class Frm_UI_EcoExpResultsPopOver
     Public Sub Paint()
         Dim drawing As New Cls_РисованиеИнтерфейса
         BackgroundImage = drawing.ЭкономикуОпыт()
+        ClientSize = BackgroundImage.Size
     End Sub
 End Class

@@ -31,7 +31,6 @@ Public Module Mod_Глобальный
     ''' caller and changes nothing.
     ''' </summary>
     Public Sub РазместитьМоюФормуПоЦентруДругой(моя As Form, другая As Form, flag As Boolean)
-        моя.StartPosition = FormStartPosition.Manual
         моя.Location = New Point(другая.Left + (другая.Width - моя.Width) \ 2, другая.Top + (другая.Height - моя.Height) \ 2)
     End Sub
 
@@ -52,14 +51,14 @@ Public Module Mod_Глобальный
     End Function
 
     Public Function ПолучитьКартинкуБлогера2020(код As Integer) As Bitmap
-        Throw New NotImplementedException()
+        Return New Cls_GetBitmap().FromSource("ui_commonResult_bob2020_blogger" & код & ".png", False)
     End Function
 
     Public Function ПолучитьКартинкуБлогера2021(код As Integer) As Bitmap
-        Throw New NotImplementedException()
+        Return New Cls_GetBitmap().FromSource("ui_commonResult_bob2021_blogger" & код & ".png", False)
     End Function
 
     Public Function ПолучитьКартинкуБлогера2025(код As Integer) As Bitmap
-        Throw New NotImplementedException()
+        Return New Cls_GetBitmap().FromSource("ui_commonResult_bob2025_blogger" & код & ".png", False)
     End Function
 End Module

@@ -116,6 +116,8 @@ Partial Public Class frm_UI_BattleResult
     ''' selection has been applied.
     ''' </summary>
     Private Sub BattleResult_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Mono raises Shown even when Load has closed the window.
+        If IsDisposed Then Exit Sub
         ВыбранДругойИгрок(выбранныйВТаблице_BattleID)
         loadComplete = True
     End Sub

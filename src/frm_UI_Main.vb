@@ -92,6 +92,7 @@ Partial Public Class frm_UI_Main
     End Sub
 
     Private Sub Button_BattleResult_Click(sender As Object, e As EventArgs) Handles Button_BattleResult.Click
+        If frm_UI_BattleResult.Visible Then frm_UI_BattleResult.Close()
         frm_UI_BattleResult.Show()
     End Sub
 

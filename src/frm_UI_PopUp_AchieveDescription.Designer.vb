@@ -31,25 +31,29 @@ Partial Class frm_UI_PopUp_AchieveDescription
         Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.PictureBox1.Name = "PictureBox1"
         '
-        'Label1
-        '
-        Me.Label1.Location = New System.Drawing.Point(92, 6)
-        Me.Label1.Size = New System.Drawing.Size(200, 20)
-        Me.Label1.AutoSize = False
-        Me.Label1.Name = "Label1"
-        '
         'Label2
         '
-        Me.Label2.Location = New System.Drawing.Point(92, 30)
-        Me.Label2.Size = New System.Drawing.Size(200, 80)
-        Me.Label2.AutoSize = False
+        Me.Label2.AutoSize = True
+        Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold)
+        Me.Label2.ForeColor = System.Drawing.Color.WhiteSmoke
+        Me.Label2.Location = New System.Drawing.Point(92, 6)
+        Me.Label2.MaximumSize = New System.Drawing.Size(300, 0)
         Me.Label2.Name = "Label2"
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.ForeColor = System.Drawing.Color.LightGray
+        Me.Label1.Location = New System.Drawing.Point(92, 30)
+        Me.Label1.MaximumSize = New System.Drawing.Size(300, 0)
+        Me.Label1.Name = "Label1"
         '
         'frm_UI_PopUp_AchieveDescription
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(300, 120)
+        Me.BackColor = System.Drawing.Color.FromArgb(25, 23, 17)
+        Me.ClientSize = New System.Drawing.Size(398, 92)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.PictureBox1)
