@@ -23,9 +23,10 @@ Partial Public Class Frm_ReplaysManager
         Dim LineWithWN8 As Integer = 57
         Dim LineWithEFF As Integer = 71
 
-        ' Walks DefaultView, so the current filter and sort decide which rows are counted.
-        For VR = 0 To VirTable.DefaultView.Count - 1
-            Dim VirRow As DataRow = VirTable.DefaultView.Item(VR).Row
+        ' Walks the DefaultView of the table in the grid (collection or favourites), so the current
+        ' filter and sort decide which rows are counted.
+        For VR = 0 To ТаблицаВГриде().DefaultView.Count - 1
+            Dim VirRow As DataRow = ТаблицаВГриде().DefaultView.Item(VR).Row
 
             If CBool(VirRow(ColumnNames.Roll_FromRandomMode)) Then
 
@@ -72,6 +73,11 @@ Partial Public Class Frm_ReplaysManager
                     End If
                 End If
 
+                ' Marks on the gun come only from random battles, so the assist for them is summed
+                ' and averaged over these rows alone.
+                CurrentResults.AssistForMarks_Summ += VirRow(ColumnNames.ResultAssistForMarks)
+                CurrentResults.RandomRowsCounter += 1
+
                 With ResultsFor_EFF_Calculation
                     .battles += 1
                     .capture_points += VirRow(ColumnNames.ResultCapturePoints)
@@ -89,7 +95,6 @@ Partial Public Class Frm_ReplaysManager
             ' Runs for every row in the view, not only random-mode rows, so these totals and
             ' RowsCounter cover all visible replays. WN8 and EFF only see random-mode rows.
             With CurrentResults
-                .AssistForMarks_Summ += VirRow(ColumnNames.ResultAssistForMarks)
                 .AssistRadio_Summ += VirRow(ColumnNames.ResultAssistRadio)
                 .AssistStun_Summ += VirRow(ColumnNames.ResultAssistStun)
                 .AssistTracks_Summ += VirRow(ColumnNames.ResultAssistTracks)
@@ -119,7 +124,7 @@ Partial Public Class Frm_ReplaysManager
             CurrentResults.AssistForMarks_Summ = 0
         End If
 
-        CurrentResults.RowsCounter = VirTable.DefaultView.Count
+        CurrentResults.RowsCounter = ТаблицаВГриде().DefaultView.Count
 
         Dim StatsCalculator As New Cls_WR_StatisticsCalculator
         ' The dictionary is non-empty exactly when at least one random-mode row exists. The same
@@ -233,7 +238,7 @@ Partial Public Class Frm_ReplaysManager
 
         ' Время в ожидании
         ' Грубая прикидка на ожидание боя исходя из среднего времени ожидания почти половины рандомных боёв европейских серверов
-        InBattle = VirTable.DefaultView.Count * 0.5
+        InBattle = ТаблицаВГриде().DefaultView.Count * 0.5
         InHour = Math.Floor(InBattle / 60)
         InBattle -= InHour * 60
         Dim d_InQueue As New OneStringOfResults With {.Name = TextInQueue, .Summ = СуммуВСтроку(InHour), .Aver = CStr(InBattle)}
@@ -283,7 +288,7 @@ Partial Public Class Frm_ReplaysManager
                     Dim NewSumm As String = If(OneStr.Summ <> " 0", OneStr.Summ & GetTimesName.ForHours(OneStr.Summ), "")
                     ' Zero minutes with no hours while the view has rows means no battle length
                     ' was read, so the user is asked to reindex instead of seeing 0.
-                    Dim NewAver As String = If(NewSumm <> "", OneStr.Aver & GetTimesName.ForMinutes(OneStr.Aver), If(OneStr.Aver = "0" AndAlso VirTable.DefaultView.Count > 0, "Переиндексируйте!", OneStr.Aver & GetTimesName.ForMinutes(OneStr.Aver)))
+                    Dim NewAver As String = If(NewSumm <> "", OneStr.Aver & GetTimesName.ForMinutes(OneStr.Aver), If(OneStr.Aver = "0" AndAlso ТаблицаВГриде().DefaultView.Count > 0, "Переиндексируйте!", OneStr.Aver & GetTimesName.ForMinutes(OneStr.Aver)))
                     ' The time text spans both value columns plus their separators.
                     CurrStr &= ВыровнятьСтрокуВправоНаДлину(NewSumm & NewAver, Length_aver + Length_Summ + 2, True)
 

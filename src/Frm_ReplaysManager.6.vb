@@ -29,24 +29,6 @@ Partial Public Class Frm_ReplaysManager
     End Sub
 
     ''' <summary>
-    ''' Issue 8 (column settings) fills this; the load runs without it.
-    ''' </summary>
-    Public Sub Load_ColumnVisibles()
-    End Sub
-
-    ''' <summary>
-    ''' Issue 8 (favourites) fills this; the load runs without it.
-    ''' </summary>
-    Public Sub LoadFavouritesFromFile()
-    End Sub
-
-    ''' <summary>
-    ''' Issue 8 (column settings) fills this; the load runs without it.
-    ''' </summary>
-    Public Sub ПереключитьЧекБоксыВидимостиСтолбцов()
-    End Sub
-
-    ''' <summary>
     ''' True when there is a saved collection index to load into the window.
     ''' </summary>
     Public Function ЕстьДанныеРеплеевДляЗагрузки() As Boolean
@@ -59,9 +41,12 @@ Partial Public Class Frm_ReplaysManager
     ''' </summary>
     Public Sub ЗавершитьЗагрузку()
         Timer_ЗагрузкиКоллекции.Stop()
-        DGV.DataSource = VirTable
+        ' Without an index to load no worker built the tree.
+        If Not ИдётЗагрузкаКоллекции Then ПостроитьДерево()
+        ПоказатьДерево()
+        ПоказатьТаблицу(ТаблицаВГриде())
         DGV.Visible = True
-        Label_ПоказаноСтрок.Text = VirTable.DefaultView.Count
+        ПоказатьДниБоёв(False)
         ОтобразитьРазмерИндекса()
         ИдётЗагрузкаКоллекции = False
         If КоллекцияЕщёНеЗагружена AndAlso FoldersWithReplays.Rows.Count > 0 Then
@@ -90,7 +75,10 @@ Partial Public Class Frm_ReplaysManager
     ''' in a number column; the day, month and year come from Roll_DateTime.
     ''' </summary>
     Public Sub ЗаполнитьСтрокуТаблицыРеплеев(ByVal Row As DataRow, ByVal MiniKey As String, ByVal FilePath As String)
-        Dim мини As Cls_Mini_OneReplay = MiniReplay_Datas(MiniKey)
+        ЗаполнитьСтрокуТаблицыРеплеев(Row, MiniReplay_Datas(MiniKey), FilePath)
+    End Sub
+
+    Public Sub ЗаполнитьСтрокуТаблицыРеплеев(ByVal Row As DataRow, ByVal мини As Cls_Mini_OneReplay, ByVal FilePath As String)
         For Each столбец As DataColumn In Row.Table.Columns
             Dim свойство = GetType(Cls_Mini_OneReplay).GetProperty(столбец.ColumnName)
             If свойство Is Nothing Then Continue For
@@ -140,10 +128,12 @@ Partial Public Class Frm_ReplaysManager
     End Sub
 
     ''' <summary>
-    ''' Step 4; issue 8 adds the tree and the battle dates here.
+    ''' Step 4: the tree and the battle dates of the filled table, shown by ЗавершитьЗагрузку.
     ''' </summary>
     Private Sub BW_LoadCollectionToUI_DoWork(sender As Object, e As DoWorkEventArgs) Handles BW_LoadCollectionToUI.DoWork
         MiniReplStatus.Operation = "Операция 4 из 4: Отображение коллекции"
+        ПостроитьДерево()
+        СобратьДатыБоёв()
     End Sub
 
     Private Sub BW_LoadCollectionToUI_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BW_LoadCollectionToUI.RunWorkerCompleted
@@ -233,41 +223,7 @@ Partial Public Class Frm_ReplaysManager
 
 #End Region
 
-#Region "Фильтры"
-
-    Public Sub ДобавитьФильтрПлюс()
-        Throw New NotImplementedException()
-    End Sub
-
-    Public Sub ДобавитьФильтрМинус()
-        Throw New NotImplementedException()
-    End Sub
-
-    Public Sub СбросФильтра()
-        Throw New NotImplementedException()
-    End Sub
-
-    ''' <summary>
-    ''' Fills the lists of battle days and months. Button_NoFilter calls it with True after the
-    ''' filter is reset.
-    ''' </summary>
-    Public Sub ЗаполнитьДатыБоёв(ByVal ПослеСбросаФильтра As Boolean)
-        Throw New NotImplementedException()
-    End Sub
-
-    ''' <summary>
-    ''' Issue 8 (filters) fills this; the grid's context menu runs without it.
-    ''' </summary>
-    Public Sub ИзменилсяВыборЯчейки()
-    End Sub
-
-#End Region
-
-#Region "Избранное и главная форма"
-
-    Public Sub ShowFavouritesInGrid()
-        Throw New NotImplementedException()
-    End Sub
+#Region "Главная форма"
 
     ''' <summary>
     ''' Opens the replay of the given DGV row in the main window.

@@ -4,4 +4,11 @@
 ''' </summary>
 Public Class Frm_SummaryAndAverage
 
+    ''' <summary>
+    ''' The window opens beside the mouse, where the ∑ button was clicked.
+    ''' </summary>
+    Private Sub Frm_SummaryAndAverage_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Location = Cursor.Position + New Size(12, 12)
+    End Sub
+
 End Class
