@@ -373,12 +373,12 @@ Public Class Cls_WR_StatisticsCalculator
     ''' The column of the WN8 table whose header (row 0) is that value type, e.g. "expDamage" gives 4.
     ''' </summary>
     Private Function ПолучитьИндекс_wn8_заголовка_ПоТипу(типЗначения As String) As Integer
-        Dim книгаСтатистик As New cls_DATA_statistics
-        For i = 0 To книгаСтатистик.КолвоСтолбцов_infoForWn8() - 1
-            If книгаСтатистик.ПолучитьЗначениеWN8(0, i) = типЗначения Then Return i
+        For i = 0 To ТаблицаWN8.КолвоСтолбцов_infoForWn8() - 1
+            If ТаблицаWN8.ПолучитьЗначениеWN8(0, i) = типЗначения Then Return i
         Next
         Return -1
     End Function
+    Private Shared ReadOnly ТаблицаWN8 As New cls_DATA_statistics
     Private Function РассчитатьРейтингEFF(TIER As Double, damage_dealt As Double, frags As Double, spotted As Double, capture_points As Double, dropped_capture_points As Double, battles As Double) As Double
         Try
             Dim averageDMG = damage_dealt / battles

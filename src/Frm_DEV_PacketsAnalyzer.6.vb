@@ -446,13 +446,11 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
         If RePaColl.AllPacketsCount = 0 Then Exit Sub
         If Not BW_MapPainter.IsBusy Then
             Dim wanted As Byte() = ИскомыеБайты()
-            Dim gamers As HashSet(Of Integer) = Nothing
             ' The player lists are used once the indexing has filled them.
-            If CheckBox_GamerSearchOn.Checked AndAlso Not IndexingIsNeed AndAlso Not (RB_ThisGamer.Checked AndAlso ComboBox_Gamer.Text = "") Then
-                gamers = New HashSet(Of Integer)(ПакетыФильтраИгроков())
-            End If
+            Dim gamersOn As Boolean = CheckBox_GamerSearchOn.Checked AndAlso Not IndexingIsNeed AndAlso Not (RB_ThisGamer.Checked AndAlso ComboBox_Gamer.Text = "")
             Dim filter As String = $"{ComboBox_Type.Text}|{ComboBox_Len.Text}|{Num_Position.Value}|" &
-                If(wanted Is Nothing, "", String.Join(".", wanted)) & "|" & If(gamers Is Nothing, "", String.Join(".", gamers))
+                If(wanted Is Nothing, "", String.Join(".", wanted)) & "|" &
+                If(gamersOn, $"{RB_ReplayAuthor.Checked}{RB_SuperID.Checked}{RB_AnyGamer.Checked}{RB_ExcludeGamers.Checked}{ComboBox_Gamer.Text}", "")
             If NeedRepaintMap OrElse filter <> ФильтрНарисованнойКарты Then
                 NeedRepaintMap = False
                 ФильтрНарисованнойКарты = filter
@@ -460,7 +458,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                 comboBox_Len_For_BW = ComboBox_Len.Text
                 bytesFilter_For_BW = wanted
                 bytesPosition_For_BW = CInt(Num_Position.Value)
-                gamersList_For_BW = gamers
+                gamersList_For_BW = If(gamersOn, New HashSet(Of Integer)(ПакетыФильтраИгроков()), Nothing)
                 Dim needBack As Boolean = Not КартаПакетов.ThisReplayOK(RePaColl.AllPacketsCount) OrElse Not КартаПакетов.BackMapIsDone()
                 BW_MapPainter.RunWorkerAsync(needBack)
             End If

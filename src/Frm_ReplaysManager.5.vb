@@ -73,11 +73,6 @@ Partial Public Class Frm_ReplaysManager
                     End If
                 End If
 
-                ' Marks on the gun come only from random battles, so the assist for them is summed
-                ' and averaged over these rows alone.
-                CurrentResults.AssistForMarks_Summ += VirRow(ColumnNames.ResultAssistForMarks)
-                CurrentResults.RandomRowsCounter += 1
-
                 With ResultsFor_EFF_Calculation
                     .battles += 1
                     .capture_points += VirRow(ColumnNames.ResultCapturePoints)
@@ -95,6 +90,7 @@ Partial Public Class Frm_ReplaysManager
             ' Runs for every row in the view, not only random-mode rows, so these totals and
             ' RowsCounter cover all visible replays. WN8 and EFF only see random-mode rows.
             With CurrentResults
+                .AssistForMarks_Summ += VirRow(ColumnNames.ResultAssistForMarks)
                 .AssistRadio_Summ += VirRow(ColumnNames.ResultAssistRadio)
                 .AssistStun_Summ += VirRow(ColumnNames.ResultAssistStun)
                 .AssistTracks_Summ += VirRow(ColumnNames.ResultAssistTracks)

@@ -5,10 +5,10 @@
 Public Class Frm_UI_Routes
 
     ''' <summary>
-    ''' Shows the routes layer of ThisReplay.
+    ''' Shows the routes layer of ThisReplay over its minimap.
     ''' </summary>
     Public Sub Показать()
-        PictureBox_Routes.Image = ThisReplay.Arena.MapPrefs.СлойМаршрутовДляГлавнойФормы
+        PictureBox_Routes.Image = New Cls_РисованиеИнтерфейса().ПолучитьМиникарту()
         Show()
         Activate()
     End Sub

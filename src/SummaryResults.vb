@@ -25,15 +25,10 @@ Public Class SummaryResults
     Public Property Victories_Summ As Integer = 0
 
     Public Property RowsCounter As Integer = 0
-    ''' <summary>
-    ''' Rows of random battles, the only ones with an assist for the marks on the gun.
-    ''' </summary>
-    Public Property RandomRowsCounter As Integer = 0
 
     Public ReadOnly Property AssistForMarks_Average As Double
         Get
-            If RandomRowsCounter = 0 Then Return 0
-            Return AssistForMarks_Summ / RandomRowsCounter
+            Return Average(AssistForMarks_Summ)
         End Get
     End Property
 

@@ -7,6 +7,8 @@ Imports System.IO
 ''' </summary>
 Public Class cls_Шрифты
     Private Shared ReadOnly Семейства As New Dictionary(Of String, FontFamily)
+    ''' <summary>The loaded fonts live as long as their collection, so it is kept with them.</summary>
+    Private Shared ReadOnly Коллекция As New PrivateFontCollection
 
     Public Function Использовать_Cuprum_Bold(size As Single) As Font
         Return New Font(Семейство("CUPRUM_BOLD", My.Resources.CUPRUM_BOLD), size, FontStyle.Bold)
@@ -30,9 +32,9 @@ Public Class cls_Шрифты
             Directory.CreateDirectory(FontsPath)
             Dim файл As String = Path.Combine(FontsPath, имя & ".ttf")
             If Not File.Exists(файл) Then File.WriteAllBytes(файл, данные)
-            Dim коллекция As New PrivateFontCollection
-            коллекция.AddFontFile(файл)
-            семья = коллекция.Families(0)
+            Dim было As FontFamily() = Коллекция.Families
+            Коллекция.AddFontFile(файл)
+            семья = Коллекция.Families.First(Function(f) Not было.Contains(f))
         End If
         Семейства.Add(имя, семья)
         Return семья

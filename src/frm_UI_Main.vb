@@ -39,10 +39,21 @@ Partial Public Class frm_UI_Main
         loadingComplete = True
     End Sub
 
+    Private показанныйРеплей As String = ""
+
+    ''' <summary>
+    ''' The collection reads its replays into ThisReplay too, so the window's own replay is read
+    ''' again when the window comes back.
+    ''' </summary>
+    Private Sub frm_UI_Main_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
+        If Visible AndAlso показанныйРеплей <> "" AndAlso ThisReplay.FileOnHdd.Adress <> показанныйРеплей Then ОткрытьРеплей(показанныйРеплей)
+    End Sub
+
     ''' <summary>
     ''' Reads the replay for this window and shows what it holds.
     ''' </summary>
     Public Sub ОткрытьРеплей(путь As String)
+        показанныйРеплей = путь
         ПрочитатьРеплей(путь, GlobalPref.ReadModes.ForUI)
         ПоказатьРеплей()
     End Sub

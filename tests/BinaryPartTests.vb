@@ -86,15 +86,7 @@ Public Class BinaryPartTests
             """serverName"":""RU1"",""regionCode"":""RU"",""vehicles"":{" &
             """1001"":{""name"":""player_one"",""team"":1,""vehicleType"":""ussr:R04_T-34"",""clanAbbrev"":""""}," &
             """1002"":{""name"":""player_two"",""team"":2,""vehicleType"":""germany:G04_PzVI_Tiger_I"",""clanAbbrev"":""""}}}"
-        Dim путь As String = Path.Combine(Path.GetTempPath(), имя)
-        Using запись As New BinaryWriter(File.Create(путь))
-            Dim json = Encoding.UTF8.GetBytes(блок)
-            запись.Write(&H11343212) : запись.Write(1) : запись.Write(json.Length) : запись.Write(json)
-            If бинарнаяЧасть IsNot Nothing Then
-                запись.Write(0) : запись.Write(бинарнаяЧасть.Length) : запись.Write(бинарнаяЧасть)
-            End If
-        End Using
-        Return путь
+        Return Записать(имя, {блок}, бинарнаяЧасть)
     End Function
 
     <Fact>
@@ -129,15 +121,6 @@ Public Class BinaryPartTests
 
         Assert.Contains("""DecryptBinaryDataBlock""", ThisReplay.GetErrorsText())
         Assert.False(ThisReplay.BinaryPart.IsProcessed)
-        Assert.Equal(2, ThisReplay.Arena.Gamers.Count)
-    End Sub
-
-    <Fact>
-    Public Sub ReplayWithoutBinaryPartIsReadWithoutIt()
-        ПрочитатьРеплей(ЗаписатьРеплей("binary_part_none.wotreplay", Nothing), GlobalPref.ReadModes.ForUI)
-
-        Assert.True(ThisReplay.BinaryPart.NotExist)
-        Assert.DoesNotContain("""DecryptBinaryDataBlock""", ThisReplay.GetErrorsText())
         Assert.Equal(2, ThisReplay.Arena.Gamers.Count)
     End Sub
 

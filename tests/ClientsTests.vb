@@ -8,6 +8,13 @@ Imports source
 ''' program is stubs/GameClient, built before the tests).
 ''' </summary>
 Public Class ClientsTests
+    Implements IDisposable
+
+    Private ReadOnly ПрежнийФайлПутей As String = GlobalPref.ФайлПутейкКлиентам
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GlobalPref.ФайлПутейкКлиентам = ПрежнийФайлПутей
+    End Sub
 
     Private Shared Function СобранныйСтаб() As String
         Dim папка As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)

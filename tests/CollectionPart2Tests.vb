@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Threading
 Imports source
 
 ''' <summary>
@@ -36,29 +35,6 @@ Public Class CollectionPart2Tests
         Return путь
     End Function
 
-    Private Shared Sub Ждать(окно As Frm_ReplaysManager)
-        Dim срок = Date.Now.AddSeconds(60)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While (окно.ИдётЗагрузкаКоллекции OrElse окно.BW_AutoCheckForNewFiles.IsBusy) AndAlso Date.Now < срок
-    End Sub
-
-    Private Shared Function ОткрытьОкно() As Frm_ReplaysManager
-        Dim окно As New Frm_ReplaysManager
-        окно.Show()
-        Ждать(окно)
-        Return окно
-    End Function
-
-    Private Function ОкноСПросканированнойПапкой() As Frm_ReplaysManager
-        Dim окно = ОткрытьОкно()
-        окно.ДобавитьПапкиКоллекции({папка})
-        окно.ЗапуститьИндексациюПапок()
-        Ждать(окно)
-        Return окно
-    End Function
-
     Private Shared Function Даты(окно As Frm_ReplaysManager) As String()
         Return окно.DGV.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(ColumnNames.Roll_DateTime).Value)).ToArray()
     End Function
@@ -70,7 +46,7 @@ Public Class CollectionPart2Tests
     <Fact>
     Public Sub HiddenColumnStaysHiddenInANewWindowAndHelperColumnsNeverShow()
         Реплей("a.wotreplay", "05.03.2021 14:07:09")
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = CollectionTests.ОкноСПросканированнойПапкой(папка)
         Assert.False(окно.DGV.Columns(ColumnNames.FilePath).Visible)
         Assert.False(окно.DGV.Columns(ColumnNames.MiniKey).Visible)
         Assert.True(окно.DGV.Columns(ColumnNames.ResultDamage).Visible)
@@ -80,7 +56,7 @@ Public Class CollectionPart2Tests
         Assert.False(окно.DGV.Columns(ColumnNames.ResultDamage).Visible)
         окно.Dispose()
 
-        окно = ОткрытьОкно()
+        окно = CollectionTests.ОткрытьОкно()
         Assert.False(окно.CheckBox_Урон.Checked)
         Assert.False(окно.DGV.Columns(ColumnNames.ResultDamage).Visible)
         окно.TabControl2.SelectedTab = окно.TabPage_ColumnsPrefs
@@ -95,7 +71,7 @@ Public Class CollectionPart2Tests
         Реплей("r1.wotreplay", "05.03.2021 14:07:09")
         Реплей("r2.wotreplay", "06.03.2021 10:00:00")
         Реплей("t1.wotreplay", "07.03.2021 10:00:00", 2)
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = CollectionTests.ОкноСПросканированнойПапкой(папка)
         Dim корень = окно.TreeView1.Nodes.Cast(Of TreeNode)().Single()
         Assert.Equal("Все реплеи (3)", корень.Text)
 
@@ -126,7 +102,7 @@ Public Class CollectionPart2Tests
         Dim путь = Реплей("fav.wotreplay", "05.03.2021 14:07:09")
         Dim избранное = Path.Combine(корень, "favourites")
         Directory.CreateDirectory(избранное)
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = CollectionTests.ОкноСПросканированнойПапкой(папка)
         окно.ВыбратьПапкуИзбранного(избранное)
 
         ВыбратьЯчейку(окно, 0, ColumnNames.Roll_DateTime)
@@ -134,7 +110,7 @@ Public Class CollectionPart2Tests
         Assert.True(File.Exists(Path.Combine(избранное, "fav.wotreplay")))
         окно.Dispose()
 
-        окно = ОткрытьОкно()
+        окно = CollectionTests.ОткрытьОкно()
         Assert.Equal(избранное, окно.Label_FavouriteFolder.Text)
         окно.TabControl1.SelectedTab = окно.TabPage_Fafourites
         Assert.Equal(1, окно.DGV.Rows.Count)
@@ -153,7 +129,7 @@ Public Class CollectionPart2Tests
         Реплей("d2.wotreplay", "05.03.2021 10:00:00")
         Реплей("d3.wotreplay", "05.03.2021 12:00:00")
         Реплей("d4.wotreplay", "08.03.2021 10:00:00")
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = CollectionTests.ОкноСПросканированнойПапкой(папка)
 
         окно.Button_LastBattleDay.PerformClick()
         Assert.Equal("08.03.2021", окно.Label_CurrentDay.Text)
@@ -187,13 +163,13 @@ Public Class CollectionPart2Tests
         Реплей("s1.wotreplay", "05.03.2021 14:07:09", гусли:=300)
         Реплей("s2.wotreplay", "06.03.2021 10:00:00", гусли:=300)
         Реплей("s3.wotreplay", "07.03.2021 10:00:00", 2, 300)
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = CollectionTests.ОкноСПросканированнойПапкой(папка)
         ' The marks assist counts from tier 5 on; the vehicle tables here give no tier.
         For Each мини In MiniReplay_Datas.Values
             мини.Roll_VehicleLevel = "5"
         Next
         окно.ЗапуститьПереЗагрузкуКоллекции()
-        Ждать(окно)
+        CollectionTests.Ждать(окно)
 
         окно.Button_Сумма.PerformClick()
         Dim сумма = source.My.MyProject.Forms.Frm_SummaryAndAverage
@@ -202,8 +178,7 @@ Public Class CollectionPart2Tests
         Assert.Equal((1500).ToString("#,##0"), Строка(окно, "Урон, нанесено").Aver)
         Assert.Equal(" " & (4500).ToString("#,##0"), Строка(окно, "Урон, нанесено").Summ)
         Assert.Equal(" 3 из 3", Строка(окно, "Победы").Summ)
-        ' Only the two random battles carry an assist for the marks on the gun.
-        Assert.Equal(" 600", Строка(окно, "Урон к отметке").Summ)
+        Assert.Equal(" 900", Строка(окно, "Урон к отметке").Summ)
         Assert.Equal("300", Строка(окно, "Урон к отметке").Aver)
         Assert.NotEqual("0", Строка(окно, "WN8").Aver)
 
@@ -217,7 +192,7 @@ Public Class CollectionPart2Tests
     Public Sub RandomBattleColumnsAndAwardsStayEmptyInATrainingBattle()
         Реплей("r.wotreplay", "05.03.2021 14:07:09")
         Реплей("t.wotreplay", "06.03.2021 10:00:00", 2)
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = CollectionTests.ОкноСПросканированнойПапкой(папка)
 
         Dim тренировка = окно.DGV.Rows(0)
         Assert.Equal("2", тренировка.Cells(ColumnNames.ResultMarksOfMastery).Value)

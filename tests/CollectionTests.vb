@@ -32,7 +32,7 @@ Public Class CollectionTests
         Return путь
     End Function
 
-    Private Shared Sub Ждать(окно As Frm_ReplaysManager)
+    Friend Shared Sub Ждать(окно As Frm_ReplaysManager)
         Dim срок = Date.Now.AddSeconds(60)
         Do
             Application.DoEvents()
@@ -40,7 +40,7 @@ Public Class CollectionTests
         Loop While (окно.ИдётЗагрузкаКоллекции OrElse окно.BW_AutoCheckForNewFiles.IsBusy) AndAlso Date.Now < срок
     End Sub
 
-    Private Shared Function ОткрытьОкно() As Frm_ReplaysManager
+    Friend Shared Function ОткрытьОкно() As Frm_ReplaysManager
         Dim окно As New Frm_ReplaysManager
         окно.Show()
         Ждать(окно)
@@ -48,7 +48,7 @@ Public Class CollectionTests
     End Function
 
     ''' <summary>The folder as a dropped one is added, then scanned as the index button does.</summary>
-    Private Function ОкноСПросканированнойПапкой() As Frm_ReplaysManager
+    Friend Shared Function ОкноСПросканированнойПапкой(папка As String) As Frm_ReplaysManager
         Dim окно = ОткрытьОкно()
         окно.ДобавитьПапкиКоллекции({папка})
         окно.ЗапуститьИндексациюПапок()
@@ -62,7 +62,7 @@ Public Class CollectionTests
         Реплей("second.WOTREPLAY", "06.03.2021 10:00:00")
         File.WriteAllText(Path.Combine(папка, "broken.wotreplay"), "это не реплей")
 
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = ОкноСПросканированнойПапкой(папка)
 
         Assert.EndsWith("Моя коллекция (бета-версия)", окно.Text)
         Assert.Equal("20210305140709_02_malinovka_10001", MiniReplay_Files(первый))
@@ -78,7 +78,7 @@ Public Class CollectionTests
         Реплей("copy1.wotreplay")
         Реплей("copy2.wotreplay")
 
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = ОкноСПросканированнойПапкой(папка)
 
         Assert.Equal(2, MiniReplay_Files.Count)
         Assert.Equal(1, MiniReplay_Datas.Count)
@@ -91,7 +91,7 @@ Public Class CollectionTests
     Public Sub SavedIndexLoadsIntoANewWindow()
         Dim путь = Реплей("saved.wotreplay")
         File.WriteAllText(Path.Combine(папка, "broken.wotreplay"), "это не реплей")
-        ОкноСПросканированнойПапкой().Dispose()
+        ОкноСПросканированнойПапкой(папка).Dispose()
         Dim запись As String = MiniReplay_Datas.Values.Single().GetJson()
         MiniReplay_Files.Clear()
         MiniReplay_Datas.Clear()
@@ -111,7 +111,7 @@ Public Class CollectionTests
     Public Sub DeletedReplayGoesToTrashAndStaysOutOfSavedIndex()
         Dim удаляемый = Реплей("deleted.wotreplay")
         Реплей("kept.wotreplay", "06.03.2021 10:00:00")
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = ОкноСПросканированнойПапкой(папка)
 
         окно.DeleteAllSelectedFromCollection(New List(Of String) From {удаляемый})
         Ждать(окно)
@@ -129,7 +129,7 @@ Public Class CollectionTests
     <Fact>
     Public Sub RowOpensItsReplayInTheMainWindow()
         Реплей("opened.wotreplay")
-        Dim окно = ОкноСПросканированнойПапкой()
+        Dim окно = ОкноСПросканированнойПапкой(папка)
 
         окно.ОткрытьРеплейВГлавнойФорме(0)
 

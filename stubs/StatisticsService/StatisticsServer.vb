@@ -1,3 +1,4 @@
+' STAND-IN: the HTTP server of the statistics stand-in (see Program.vb), answering from accounts.json.
 Imports System.IO
 Imports System.Net
 Imports System.Text
