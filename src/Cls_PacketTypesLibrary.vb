@@ -18,7 +18,7 @@ Public Class Cls_PacketTypesLibrary
                      $"UInt32 с байта {If(packetType = 6, 12, 8)}: кол-во байт до конца пакета.")
         Next
         Добавить(library, TypePacketID.CoordinalsAndTime, "Координаты машины",
-                 "Int32 с байта 8: battleID машины, затем Int32-разделитель." & vbNewLine &
+                 "Int32 с байта 8: battleID машины, затем Int32-разделитель (с 1.20 - два)." & vbNewLine &
                  "Если разделитель 0, далее X, Y, Z (Single).")
         Добавить(library, 24, "Версия клиента", "UInt32 с байта 8: длина строки; с байта 12: версия клиента.")
         Добавить(library, TypePacketID.ChatMessage_ForNew, "Сообщение чата",

@@ -91,7 +91,7 @@ Partial Module Mod_MyReplays
 
             Dim numVersion = ThisReplay.ClientVersion.LongDigits
             Dim aboveMarch2023 = False
-            If numVersion < 9_1400_000_000_000 Then
+            If numVersion >= 1200000000000000 Then
                 aboveMarch2023 = True
             End If
 

@@ -66,6 +66,12 @@ Partial Public Class frm_UI_Main
         Button_PacketsAnalyzer.Enabled = ThisReplay.BinaryPart.IsProcessed
         Button_Chat.Enabled = ThisReplay.BinaryPart.ChatContent <> ""
         Button_Routes.Enabled = ThisReplay.Arena.MapPrefs.СлойМаршрутовДляГлавнойФормы IsNot Nothing
+        If Frm_UI_Chat.Visible Then
+            If Button_Chat.Enabled Then Frm_UI_Chat.Показать() Else Frm_UI_Chat.Close()
+        End If
+        If Frm_UI_Routes.Visible Then
+            If Button_Routes.Enabled Then Frm_UI_Routes.Показать() Else Frm_UI_Routes.Close()
+        End If
     End Sub
 
     ''' <summary>

@@ -40,7 +40,7 @@ Public Class BinaryPartTests
     End Function
 
     Private Shared Function Позиция(танк As Integer, разделитель As Integer, x As Single, y As Single, z As Single) As Byte()
-        Return Пакет(TypePacketID.CoordinalsAndTime, Байты(танк, разделитель, x, y, z))
+        Return Пакет(TypePacketID.CoordinalsAndTime, Байты(танк, 0, разделитель, x, y, z))
     End Function
 
     Private Shared ReadOnly Пакеты As Byte()() = {
