@@ -125,7 +125,7 @@ Public Class Cls_ThisReplayMap
         Dim FilePath As String = IO.Path.Combine(Application.StartupPath, "3 CombineMap.png")
         resultMap.Save(FilePath, Imaging.ImageFormat.Png)
         resultMap.Dispose()
-        Process.Start(Application.StartupPath)
+        ОткрытьПапкуИлиСсылку(Application.StartupPath)
     End Sub
     Public Sub SaveBackMapToHdd()
         Dim FilePath As String = IO.Path.Combine(Application.StartupPath, "1 BackMap.png")

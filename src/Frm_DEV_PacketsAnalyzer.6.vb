@@ -623,13 +623,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
     Private Sub Button_ViewMap_Click(sender As Object, e As EventArgs) Handles Button_ViewMap.Click
         КартаПакетов.SaveBackMapToHdd()
         КартаПакетов.SaveFrontMapToHdd()
-        Try
-            КартаПакетов.SaveCombineMapToHdd()
-        Catch ex As System.ComponentModel.Win32Exception
-            ' The files are saved before the folder is opened; where no program opens a folder
-            ' (Mono on Linux), the folder is named instead.
-            MsgBox($"Карта сохранена в папке {Application.StartupPath}", MsgBoxStyle.Information)
-        End Try
+        КартаПакетов.SaveCombineMapToHdd()
     End Sub
 #End Region
 

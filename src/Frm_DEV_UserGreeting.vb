@@ -25,7 +25,7 @@ Public Class Frm_DEV_UserGreeting
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim ссылка As String =
         "http://forum.tanki.su/index.php?/topic/1733561-rir-%d0%bf%d1%80%d0%be%d1%81%d0%bc%d0%be%d1%82%d1%80-%d0%b8%d0%bd%d1%84%d0%be%d1%80%d0%bc%d0%b0%d1%86%d0%b8%d0%b8-%d1%80%d0%b5%d0%bf%d0%bb%d0%b5%d1%8f-%d0%b0%d0%b2%d1%82%d0%be%d0%b7%d0%b0%d0%bf%d1%83%d1%81%d0%ba-%d0%b2-%d0%bf%d0%be%d0%b4%d1%85/page__st__520__pid__57808098#entry57808098"
-        System.Diagnostics.Process.Start(ссылка)
+        ОткрытьПапкуИлиСсылку(ссылка)
         LinkLabel1.LinkVisited = True
     End Sub
 

@@ -218,7 +218,7 @@ Partial Public Class Frm_ReplaysManager
 
     Private Sub DGV_Folders_DoubleClick(sender As Object, e As EventArgs) Handles DGV_Folders.DoubleClick
         If DGV_Folders.SelectedRows.Count = 0 Then Exit Sub
-        Process.Start(CStr(DGV_Folders.SelectedRows(0).Cells(FWR_name).Value))
+        ОткрытьПапкуИлиСсылку(CStr(DGV_Folders.SelectedRows(0).Cells(FWR_name).Value))
     End Sub
 
 #End Region

@@ -599,7 +599,7 @@ Partial Public Class Frm_ReplaysManager
     End Sub
 
     Private Sub Label_FavouriteFolder_MouseClick(sender As Object, e As MouseEventArgs) Handles Label_FavouriteFolder.MouseClick
-        If FavouriteFolder <> "" Then Process.Start(FavouriteFolder)
+        If FavouriteFolder <> "" Then ОткрытьПапкуИлиСсылку(FavouriteFolder)
     End Sub
 
     ''' <summary>

@@ -94,4 +94,13 @@ Module Mod_MyCollection
         End If
     End Sub
 
+    ''' <summary>Opens a folder or a link the way Explorer does; off Windows it goes to xdg-open.</summary>
+    Public Sub ОткрытьПапкуИлиСсылку(ByVal адрес As String)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            Process.Start(адрес)
+        Else
+            Process.Start("xdg-open", """" & адрес & """")
+        End If
+    End Sub
+
 End Module

@@ -177,13 +177,9 @@ Partial Public Class frm_UI_BattleResult
         ОткрытьСтраницу(ThisReplay.Arena.Gamers(выбранныйВТаблице_BattleID).WebResourses.WorldOfTanks)
     End Sub
 
-    ''' <summary>The page in the browser; without a browser nothing happens.</summary>
+    ''' <summary>The page in the browser.</summary>
     Private Shared Sub ОткрытьСтраницу(адрес As String)
-        If адрес = "" Then Exit Sub
-        Try
-            Process.Start(адрес)
-        Catch
-        End Try
+        If адрес <> "" Then ОткрытьПапкуИлиСсылку(адрес)
     End Sub
 #End Region
 

@@ -470,7 +470,7 @@ LabelTreeNodeAdd:
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim osn As String = "http://forum.worldoftanks.ru/index.php?/topic/1461923-%D1%83%D1%81%D1%82%D0%B0%D0%BD%D0%BE%D0%B2%D0%BB%D0%B5%D0%BD%D0%BD%D1%8B%D0%B5-%D0%BA%D0%BB%D0%B8%D0%B5%D0%BD%D1%82%D1%8B-%D1%81%D1%82%D0%B0%D1%80%D1%8B%D1%85-%D0%B2%D0%B5%D1%80%D1%81%D0%B8%D0%B9-%D0%B8%D0%B3%D1%80%D1%8B-%D0%B4%D0%BB%D1%8F-%D0%BF/"
-        Process.Start(osn)
+        ОткрытьПапкуИлиСсылку(osn)
     End Sub
 
     Private Sub TreeView1_MouseDown(sender As Object, e As MouseEventArgs) Handles TreeView1.MouseDown
@@ -630,7 +630,7 @@ LabelTreeNodeAdd:
             End If
         End If
 
-        If System.IO.Directory.Exists(АдресУзла) Then Process.Start(АдресУзла)
+        If System.IO.Directory.Exists(АдресУзла) Then ОткрытьПапкуИлиСсылку(АдресУзла)
     End Sub
 
     Private Sub DataGridView1_DoubleClick(sender As Object, e As EventArgs) Handles DataGridView1.DoubleClick
@@ -643,7 +643,7 @@ LabelTreeNodeAdd:
             Dim p2 As Integer = 44 + ind * 22
             If (курсорНадТаблицей > p1) And (курсорНадТаблицей < p2) Then
                 Dim АдресУзла As String = DataGridView1.SelectedCells(0).Value
-                If System.IO.Directory.Exists(АдресУзла) Then Process.Start(АдресУзла)
+                If System.IO.Directory.Exists(АдресУзла) Then ОткрытьПапкуИлиСсылку(АдресУзла)
             End If
         End If
     End Sub
@@ -707,7 +707,7 @@ LabelTreeNodeAdd:
     End Sub
 
     Private Sub Label_SelectedClientPath_MouseClick(sender As Object, e As MouseEventArgs) Handles Label_SelectedClientPath.MouseClick
-        If System.IO.Directory.Exists(Label_SelectedClientPath.Text) Then Process.Start(Label_SelectedClientPath.Text)
+        If System.IO.Directory.Exists(Label_SelectedClientPath.Text) Then ОткрытьПапкуИлиСсылку(Label_SelectedClientPath.Text)
     End Sub
 
     Private Sub LinkLabel1_MouseEnter(sender As Object, e As EventArgs) Handles LinkLabel1.MouseEnter
