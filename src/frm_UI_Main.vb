@@ -19,6 +19,7 @@ Partial Public Class frm_UI_Main
     End Property
 
     Private Sub frm_UI_Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ThisReplay = New Cls_WR__CurrentReplay
         Text = программаИмяВерсияДата
         Directory.CreateDirectory(GlobalPref.PrefsPath)
         Directory.CreateDirectory(GlobalPref.FontsPath)

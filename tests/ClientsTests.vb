@@ -96,6 +96,23 @@ Public Class ClientsTests
     End Sub
 
     <Fact>
+    Public Sub ClientsWindowBeforeAnyReplayListsClientsWithNoneFitting()
+        ThisReplay = Nothing
+        СоздатьКлиенты()
+        Dim главное As New frm_UI_Main()
+        главное.Show()
+
+        source.My.MyProject.Forms.frm_UI_ClientPaths.Show()
+        Application.DoEvents()
+
+        Assert.Equal(2, AllMyClients.Count)
+        Assert.Empty(FullMatchedClients)
+        Assert.NotEmpty(source.My.MyProject.Forms.frm_UI_ClientPaths.TreeView1.Nodes)
+        source.My.MyProject.Forms.frm_UI_ClientPaths.Close()
+        главное.Close()
+    End Sub
+
+    <Fact>
     Public Sub PlayStartsTheOneFittingClientWithTheReplayPath()
         Dim ехе = СоздатьКлиенты()
         ОткрытьРеплейВерсии("v.1.26.0.0 #1234")
