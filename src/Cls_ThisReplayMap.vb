@@ -22,7 +22,9 @@ Public Class Cls_ThisReplayMap
     End Function
     Public Sub Reset(ByVal packetsCount As Integer)
         ReplayPacketsCount = packetsCount
+        If BackMap IsNot Nothing Then BackMap.Dispose()
         BackMap = New Bitmap(1, 1)
+        If FrontMap IsNot Nothing Then FrontMap.Dispose()
         FrontMap = New Bitmap(1, 1)
         BackMapDone = False
         FrontMapDone = False
@@ -34,7 +36,11 @@ Public Class Cls_ThisReplayMap
     ''' the caller must not use it afterwards.
     ''' </summary>
     Public Sub AddBackMap(ByVal pict As Bitmap)
-        BackMap = New Bitmap(ПриспособитьПикчу(pict))
+        If BackMap IsNot Nothing Then BackMap.Dispose()
+        Using stretched As Bitmap = ПриспособитьПикчу(pict)
+            BackMap = New Bitmap(stretched)
+        End Using
+        If FrontMap IsNot Nothing Then FrontMap.Dispose()
         FrontMap = New Bitmap(1, 1)
         BackMapDone = True
         BackMapShowed = False
@@ -53,7 +59,10 @@ Public Class Cls_ThisReplayMap
     ''' Disposes the passed bitmap and leaves the background layer as it is.
     ''' </summary>
     Public Sub AddFrontMap(ByVal pict As Bitmap)
-        FrontMap = New Bitmap(ПриспособитьПикчу(pict))
+        If FrontMap IsNot Nothing Then FrontMap.Dispose()
+        Using stretched As Bitmap = ПриспособитьПикчу(pict)
+            FrontMap = New Bitmap(stretched)
+        End Using
         FrontMapDone = True
         FrontMapShowed = False
         pict.Dispose()
@@ -75,20 +84,22 @@ Public Class Cls_ThisReplayMap
         Dim newMap As New Bitmap(pictW, pictH)
         Using g As Graphics = Graphics.FromImage(newMap)
             g.DrawImage(пикча, 0, 0, pictW, pictH)
-            ' Minor ticks every 10 px at x = 6, 16 … 646, in rows 3–5 and 1005–1007.
-            For X1 As Integer = 6 To 649 Step 10
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1, 3, X1, 5)
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1, 1005, X1, 1007)
-            Next
-            ' Every fourth tick (x = 6, 46 … 646) is drawn 3 px wide and one row longer.
-            For X1 As Integer = 6 To 649 Step 40
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1, 2, X1, 5)
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1 + 1, 2, X1 + 1, 5)
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1 - 1, 2, X1 - 1, 5)
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1, 1005, X1, 1008)
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1 + 1, 1005, X1 + 1, 1008)
-                g.DrawLine(New Pen(Color.FromArgb(76, 255, 0)), X1 - 1, 1005, X1 - 1, 1008)
-            Next
+            Using tickPen As New Pen(Color.FromArgb(76, 255, 0))
+                ' Minor ticks every 10 px at x = 6, 16 … 646, in rows 3–5 and 1005–1007.
+                For X1 As Integer = 6 To 649 Step 10
+                    g.DrawLine(tickPen, X1, 3, X1, 5)
+                    g.DrawLine(tickPen, X1, 1005, X1, 1007)
+                Next
+                ' Every fourth tick (x = 6, 46 … 646) is drawn 3 px wide and one row longer.
+                For X1 As Integer = 6 To 649 Step 40
+                    g.DrawLine(tickPen, X1, 2, X1, 5)
+                    g.DrawLine(tickPen, X1 + 1, 2, X1 + 1, 5)
+                    g.DrawLine(tickPen, X1 - 1, 2, X1 - 1, 5)
+                    g.DrawLine(tickPen, X1, 1005, X1, 1008)
+                    g.DrawLine(tickPen, X1 + 1, 1005, X1 + 1, 1008)
+                    g.DrawLine(tickPen, X1 - 1, 1005, X1 - 1, 1008)
+                Next
+            End Using
         End Using
         Return newMap
     End Function
