@@ -185,7 +185,7 @@ Public Class Cls_WR_GamerVehicle
 		If Tags.ContainsKey(tag_Name) = True Then
 			Dim ПродолжительностьСтанаПоПротивникам As String = Replace(Tags(tag_Name), ".", ",")
 			' Kept to one decimal, so "7.46" gives 7.5; a missing tag gives 0.
-			stunDuration = Math.Round(Convert.ToDouble(ПродолжительностьСтанаПоПротивникам), 1)
+			stunDuration = Math.Round(Convert.ToDouble(ПродолжительностьСтанаПоПротивникам, New System.Globalization.NumberFormatInfo With {.NumberDecimalSeparator = ",", .NumberGroupSeparator = " "}), 1)
 		End If
 		Return stunDuration
 	End Function
@@ -214,7 +214,7 @@ Public Class Cls_WR_GamerVehicle
 			Case False : Return (Convert.ToInt32(s))
 			Case True
 				s = Replace(s, ".", ",")
-				t_float = Convert.ToSingle(s)
+				t_float = Convert.ToSingle(s, New System.Globalization.NumberFormatInfo With {.NumberDecimalSeparator = ",", .NumberGroupSeparator = " "})
 				' Convert.ToInt32 rounds to the nearest integer and sends halves to the even side,
 				' so "12.5" gives 12 and "13.5" gives 14.
 				t_int = Convert.ToInt32(t_float)
