@@ -18,10 +18,9 @@ Public Class Cls_WR_Opponent
             ЗаполнитьСвойство_Integer(Каждый_элемент, ЗаблокированоУрона, "damageBlockedByArmor")
             ЗаполнитьСвойство_Integer(Каждый_элемент, Засвечено, "spotted")
             ЗаполнитьСвойство_Long_Replace(Каждый_элемент, Криты, "crits")
-            ' This runs on every entry while Криты stays positive, including entries without
-            ' "crits", so an earlier mask is decoded again. Count, text and list are appended to
-            ' and never cleared.
-            If Криты > 0 Then
+            ' This runs only for entries that hold "crits" while Криты is positive. Count, text
+            ' and list are appended to and never cleared.
+            If Криты > 0 AndAlso TagsByIndex(Каждый_элемент).ContainsKey("crits") Then
                 РасшифроватьКриты()
             End If
             ЗаполнитьСвойство_Integer(Каждый_элемент, НанесеноУрона, "damageDealt")
@@ -145,7 +144,7 @@ Public Class Cls_WR_Opponent
     End Sub
     Private Sub ЗаполнитьСвойство_Double(ByVal index As String, ByRef свойство As Object, заголовок As String)
         If TagsByIndex(index).ContainsKey(заголовок) Then
-            свойство += Convert.ToDouble(Replace(TagsByIndex(index)(заголовок), ".", ","))
+            свойство += Convert.ToDouble(Replace(TagsByIndex(index)(заголовок), ",", "."), Globalization.CultureInfo.InvariantCulture)
         End If
     End Sub
 
