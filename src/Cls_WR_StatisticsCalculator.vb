@@ -363,10 +363,10 @@ Public Class Cls_WR_StatisticsCalculator
             Return index
         End If
         Dim result As String = книгаСтатистик.ПолучитьЗначениеWN8(index, ПолучитьИндекс_wn8_заголовка_ПоТипу(типЗначения))
-        ' The table value is turned into a Double on return, with the dot swapped for a comma
-        ' first.
-        result = Replace(result, ".", ",")
-        Return result
+        ' The table value is turned into a Double on return, with any comma swapped for a dot
+        ' first and parsed independently of the system culture.
+        result = Replace(result, ",", ".")
+        Return Double.Parse(result, System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
@@ -661,11 +661,11 @@ Public Class Cls_WR_StatisticsCalculator
     Private Property WIN_5_very_good As Double = 57.77
     Private Property WIN_6_unique As Double = 63.34
     Public Function SetWINcolor(рейтинг As String) As Color
-        Dim my_value As Integer
+        Dim my_value As Double
         Try
-            ' The percentage is rounded to an Integer before comparison. Example: "57.6" becomes
-            ' 58 and lands in the very good tier.
-            my_value = CInt(рейтинг)
+            ' The percentage is compared with its fraction kept. Example: 57.8 stays 57.8 and
+            ' lands in the very good tier.
+            my_value = CDbl(рейтинг)
         Catch ex As Exception
             my_value = 0
         End Try

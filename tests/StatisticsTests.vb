@@ -71,4 +71,11 @@ Public Class StatisticsTests
         Assert.Equal(0, нет.WN8)
     End Sub
 
+    ' The battle result passes the win percentage as it is: 57.8 lies above the very good bound
+    ' 57.77.
+    <Fact>
+    Public Sub WinPercentColourKeepsItsFraction()
+        Assert.Equal(col_5_very_good, New Cls_WR_StatisticsCalculator().SetWINcolor(57.8F))
+    End Sub
+
 End Class
