@@ -503,8 +503,8 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                 ' wfw is the last nick row. The UInt16 vehicle code is read one row further on, at
                 ' wfw+2, and its description is written at wfw+3.
                 Dim wfw As Integer = idPoint + lnc
-                ' The nick has to end inside the packet before the rows after it are marked.
-                If wfw < RePaColl.Loaded_Packet.CurrentPacketLen Then
+                ' The nick and the vehicle rows after it have to fit inside the packet before they are marked.
+                If wfw + 3 < RePaColl.Loaded_Packet.CurrentPacketLen Then
                     For x = idPoint + 1 To wfw : VirTable.Rows(x).Item(2) = "Char" : Next
                     VirTable.Rows(wfw + 2).Item(2) = "UInt16"
                     VirTable.Rows(wfw + 2).Item(4) = "VehID"
