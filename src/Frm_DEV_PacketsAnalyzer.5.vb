@@ -643,6 +643,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
         If IsNotUserChangeValue Then Exit Sub
         IsNotUserChangeValue = True
 
+        If RB_Byte.Checked Then Num_Byte1.Value = Num_SearchValue.Value
         If RB_Int16.Checked Then SetInputValueToInt16Value()
         If RB_Int32.Checked Then SetInputValueToInt32Value()
         If RB_Int64.Checked Then SetInputValueToInt64Value()
