@@ -103,7 +103,7 @@ Partial Public Class Frm_ReplaysManager
                 Dim SourceFile As String = DGV.Rows(x).Cells(ColumnNames.FilePath).Value
                 Dim NewFile As String = IO.Path.Combine(FavouriteFolder, New IO.FileInfo(SourceFile).Name)
 
-                If Not File.Exists(NewFile) Then
+                If File.Exists(SourceFile) AndAlso Not File.Exists(NewFile) Then
                     File.Copy(SourceFile, NewFile)
                 End If
 
