@@ -354,6 +354,8 @@ Partial Public Class Frm_ReplaysManager
         Dim NewWidth As Integer = Size.Width + 10
         Dim NewHeigth As Integer = Size.Height + 10
 
+        GPH.Dispose()
+        BMP.Dispose()
         BMP = New Bitmap(NewWidth, NewHeigth)
         GPH = System.Drawing.Graphics.FromImage(BMP)
         GPH.FillRectangle(BaseB, 0, 0, BMP.Width, BMP.Height)
@@ -365,8 +367,12 @@ Partial Public Class Frm_ReplaysManager
         If IsExistsForWN8 Then
             ' The x of 12 and the LineWithWN8 and LineWithEFF anchors line up with the main text
             ' drawn at 5,5 only for this font and row order.
-            GPH.DrawString(EmptyWN8, MainFont, New SolidBrush(StatsCalculator.SetWN8color(Wn8ForSeries)), 12, LineWithWN8)
-            GPH.DrawString(EmptyEFF, MainFont, New SolidBrush(StatsCalculator.SetEFcolor(EffForSeries)), 12, LineWithEFF)
+            Using WN8Brush As New SolidBrush(StatsCalculator.SetWN8color(Wn8ForSeries))
+                GPH.DrawString(EmptyWN8, MainFont, WN8Brush, 12, LineWithWN8)
+            End Using
+            Using EFFBrush As New SolidBrush(StatsCalculator.SetEFcolor(EffForSeries))
+                GPH.DrawString(EmptyEFF, MainFont, EFFBrush, 12, LineWithEFF)
+            End Using
 
         End If
 
@@ -381,8 +387,16 @@ Partial Public Class Frm_ReplaysManager
         ' Together these four fills draw a one-pixel frame around the image.
         GPH.FillRectangle(BorderB, 0, BorderHeight - 1, BorderWidth, BorderHeight)
 
+        GPH.Dispose()
+        BorderB.Dispose()
+        TextBrush.Dispose()
+        BaseB.Dispose()
+        MainFont.Dispose()
+
         ' The summary window is sized to match the image exactly.
+        Dim OldImage As Image = Frm_SummaryAndAverage.BackgroundImage
         Frm_SummaryAndAverage.BackgroundImage = BMP
+        If OldImage IsNot Nothing AndAlso OldImage IsNot BMP Then OldImage.Dispose()
         Frm_SummaryAndAverage.Width = BMP.Width
         Frm_SummaryAndAverage.Height = BMP.Height
     End Sub
