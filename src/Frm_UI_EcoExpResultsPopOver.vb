@@ -10,7 +10,9 @@ Public Class Frm_UI_EcoExpResultsPopOver
     ''' </summary>
     Public Sub Paint()
         Dim drawing As New Cls_РисованиеИнтерфейса
+        Dim oldImage As Image = BackgroundImage
         BackgroundImage = drawing.ЭкономикуОпыт()
+        If oldImage IsNot Nothing AndAlso oldImage IsNot BackgroundImage Then oldImage.Dispose()
         ClientSize = BackgroundImage.Size
     End Sub
 End Class
