@@ -51,7 +51,14 @@ Public Class Frm_UI_PopUp_BattleEff
     battleEffBitmapGr.FillRectangle(bs, w - 1, 0, 1, h)
     battleEffBitmapGr.FillRectangle(bs, 0, h - 1, w, h)
 
+    battleEffBitmapGr.Dispose()
+    battleEffBitmapBr.Dispose()
+    br.Dispose()
+    bs.Dispose()
+
+    Dim oldImage As Image = Me.BackgroundImage
     Me.BackgroundImage = battleEffBitmap
+    If oldImage IsNot Nothing Then oldImage.Dispose()
     Me.Size = newSize
 
   End Sub
@@ -94,6 +101,7 @@ Public Class Frm_UI_PopUp_BattleEff
         Case Else
           battleEffBitmapGr.DrawImage(bmp_critImg, 11, y - 4, 24, 24)
       End Select
+      bmp_critImg.Dispose()
 
       Dim s = ThisReplay.Arena.Gamers(myID).Vehicles("0").Opponents(battleID).КритическиеПоврежденияРу(criT)
       battleEffBitmapGr.DrawString(s, fnt, br, 36, y - 1)
@@ -111,20 +119,29 @@ Public Class Frm_UI_PopUp_BattleEff
 
     ' Cropped to the content. The canvas is drawn at 1,1 to leave room for the border.
     Dim resultBmp As New Bitmap(x, y)
-    Graphics.FromImage(resultBmp).DrawImage(battleEffBitmap, 1, 1, battleEffBitmap.Width, battleEffBitmap.Height)
+    Dim resultGr As Graphics = Graphics.FromImage(resultBmp)
+    resultGr.DrawImage(battleEffBitmap, 1, 1, battleEffBitmap.Width, battleEffBitmap.Height)
 
     Dim clr As Color = Color.FromArgb(60, 58, 48)
     Dim bs As New SolidBrush(clr)
 
-    With Graphics.FromImage(resultBmp)
+    With resultGr
       .FillRectangle(bs, 0, 0, 1, y)
       .FillRectangle(bs, 0, 0, x, 1)
       .FillRectangle(bs, x - 1, 0, 1, y)
       .FillRectangle(bs, 0, y - 1, x, y)
     End With
 
+    resultGr.Dispose()
+    bs.Dispose()
+    br.Dispose()
+    battleEffBitmapBr.Dispose()
+    battleEffBitmapGr.Dispose()
+    battleEffBitmap.Dispose()
 
+    Dim oldImage As Image = Me.BackgroundImage
     Me.BackgroundImage = resultBmp
+    If oldImage IsNot Nothing Then oldImage.Dispose()
     Me.Size = New Size(x, y)
 
   End Sub
