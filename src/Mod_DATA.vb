@@ -66,8 +66,8 @@ Public Class cls_DATA_servers
             ' алерт и конвертация неизвестного сервера "вручную"
             If GlobalPref.РежимРазработчикаВключен AndAlso ThisReplay.FileOnHdd.ReadMode = GlobalPref.ReadModes.ForUI Then
                 ' The prompt appears only in developer mode while reading for the UI, and the
-                ' lookup is then repeated with the same name.
-                InputBox("Найден неизвестный сервер!" & vbNewLine & "Нужно добавить его в cls_DATA_servers",
+                ' lookup is then repeated with the name typed into the prompt.
+                сервер = InputBox("Найден неизвестный сервер!" & vbNewLine & "Нужно добавить его в cls_DATA_servers",
                          "Неизвестный сервер!", сервер)
                 сервер = сервер
                 результат = ПолучитьКластер(сервер)
