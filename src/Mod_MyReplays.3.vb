@@ -99,7 +99,8 @@ Partial Module Mod_MyReplays
             ДопПеременные_Levels(ДопПеременные_TeamCounter).levels(ДопПеременные_TotalsInt) += 1
             If ДопПеременные_TotalsInt > ДопПеременные_Levels(ДопПеременные_TeamCounter).top_level Then
                 ДопПеременные_Levels(ДопПеременные_TeamCounter).top_level = ДопПеременные_TotalsInt
-            ElseIf ДопПеременные_TotalsInt < ДопПеременные_Levels(ДопПеременные_TeamCounter).low_level Then
+            End If
+            If ДопПеременные_TotalsInt < ДопПеременные_Levels(ДопПеременные_TeamCounter).low_level Then
                 ДопПеременные_Levels(ДопПеременные_TeamCounter).low_level = ДопПеременные_TotalsInt
             End If
         Next
@@ -156,6 +157,7 @@ Partial Module Mod_MyReplays
         Dim ДопПеременные_FirstKey As String = ThisReplay.Arena.Gamers(ThisReplay.Author.BattleId).GetVehiclesFirstKey
         ' Records whether the author's first vehicle key is something other than "0".
         ThisReplay.Author.DefaultVehicleIsNotZeroSymbolInKey = (ДопПеременные_FirstKey <> "0")
+        If ThisReplay.Arena.Gamers(ThisReplay.Author.BattleId).Vehicles(ДопПеременные_FirstKey).Prefs.УровеньМашины = "" Then Return
         Dim ДопПеременные_УровеньБоя As Integer = Convert.ToInt32(ThisReplay.Arena.Gamers(ThisReplay.Author.BattleId).Vehicles(ДопПеременные_FirstKey).Prefs.УровеньМашины)
         ' Places the author's vehicle against the top tier. Equal gives single-tier or top-of-list
         ' text, below gives the gap (top 10, author 8 gives " (+2 lvl)"), and above top adds
