@@ -331,7 +331,7 @@ Partial Module Mod_MyReplays
         ВычислитьРезультатыБоя()
 
         If ThisReplay.CommonTags.ContainsKey("duration") Then
-            ThisReplay.RollResult.Duration = Convert.ToDouble(Replace(ThisReplay.CommonTags("duration"), ".", ","))
+            ThisReplay.RollResult.Duration = Convert.ToDouble(Replace(ThisReplay.CommonTags("duration"), ",", "."), System.Globalization.CultureInfo.InvariantCulture)
             Dim CmnMtds As New cls_ОбщиеМетоды
             ' Convert.ToInt32 rounds half to even, so 122.5 seconds become 122 and 123.5 become
             ' 124.
