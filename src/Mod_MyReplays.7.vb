@@ -19,8 +19,8 @@ Partial Module Mod_MyReplays
         Dim ШтрафСеребро As Integer = 0
         Dim ПолученоКристаллы As Integer = 0
         Dim ПремиСеребро As Integer = 0
-        ' Starts at -1 and changes only by the "avatar" entry's event credits.
-        Dim вЕдине_ПодРазделимостьПремия As Integer = -1
+        ' Starts at 0 and changes only by the "avatar" entry's event credits.
+        Dim вЕдине_ПодРазделимостьПремия As Integer = 0
         Dim ПолученоЗолото As Integer = 0
         Dim ПолученоСвободногоОпыта As Integer = 0
         Dim ПолученоОпыта As Integer = 0
