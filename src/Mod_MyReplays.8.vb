@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Globalization
 Imports System.Reflection
 Imports source.Mod_WG_Dictionary
 Imports source.Mod_ОбщиеСтруктуры
@@ -103,7 +104,7 @@ Partial Module Mod_MyReplays
         If НанесеноЗаБой > 0 And ThisReplay.CommonTags.ContainsKey("percentFromTotalTeamDamage") Then
 
 
-            Dim ЧистыйПроцентОбщегоУрона = Convert.ToDouble(Replace(ThisReplay.CommonTags("percentFromTotalTeamDamage"), ".", ","))
+            Dim ЧистыйПроцентОбщегоУрона = Convert.ToDouble(Replace(ThisReplay.CommonTags("percentFromTotalTeamDamage"), ",", "."), CultureInfo.InvariantCulture)
 
             ' A zero share would divide by zero in the team total, so it is skipped.
             If ЧистыйПроцентОбщегоУрона > 0 Then
@@ -334,7 +335,7 @@ Partial Module Mod_MyReplays
             ' Sort key fields are team, 11 minus tier, vehicle type, vehicle, nick code and gamer
             ' key. The last field is read back after sorting, so the field order must stay fixed.
             Dim НовыйЭлемент = Команда & "|" &
-                    11 - CDbl(УровеньМашины) & "|" &
+                    (11 - CDbl(УровеньМашины)).ToString("00") & "|" &
                     ТипТехники & "|" &
                     Машина & "|" &
                     ПересчитатьНик(Ник) & "|" &
@@ -521,9 +522,11 @@ Partial Module Mod_MyReplays
                     Case GlobalPref.FileNaming.ClassSign
                         If ThisReplay.CommonTags.ContainsKey("markOfMastery") Then
                             Dim Rang = ThisReplay.CommonTags("markOfMastery")
-                            ' Unlike the folder case, "0" is not mapped. Unmapped values are
+                            ' Unlike the folder case, "0" adds nothing. Other unmapped values are
                             ' appended as they stand, with no leading space.
                             Select Case Rang
+                                Case "0"
+                                    Rang = ""
                                 Case "1"
                                     Rang = " [3 степень]"
                                 Case "2"

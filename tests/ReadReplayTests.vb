@@ -115,4 +115,19 @@ Public Class ReadReplayTests
         Assert.Equal("2:1", ThisReplay.MiniReplay.Roll_BattleScore)
     End Sub
 
+    <Fact>
+    Public Sub TeamPositionsGoFromTheHighestTierDown()
+        ThisReplay = New Cls_WR__CurrentReplay
+        For Each уровень In {"1", "2", "3"}
+            Dim игрок As New Cls_WR_Gamer With {.Name = "Игрок" & уровень, .Team = "1"}
+            игрок.Vehicles.Add("0", New Cls_WR_GamerVehicle)
+            игрок.Vehicles("0").Prefs.УровеньМашины = уровень
+            ThisReplay.Arena.Gamers.Add(уровень, игрок)
+        Next
+
+        Enrich_Sorting()
+
+        Assert.Equal({3, 2, 1}, {"1", "2", "3"}.Select(Function(ключ) ThisReplay.Arena.Gamers(ключ).ПозицияВкоманде))
+    End Sub
+
 End Class
