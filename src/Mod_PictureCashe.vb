@@ -335,6 +335,7 @@ Module Mod_PictureCashe
         If PictureCasherEmpty Then ЗаписатьОбщиеКартинкиВКеш()
         ' Empties the old dictionary object itself, so any holder of that reference sees it empty
         ' even before the reassignment below.
+        ОсвободитьКартинки(CurrentReplayPicsCasher)
         CurrentReplayPicsCasher.Clear
         Dim obj As New Cls_GetBitmap()
         CurrentReplayPicsCasher = obj.ByList(CurrentReplayPicsQueue, NotExistsPics)
@@ -360,8 +361,15 @@ Module Mod_PictureCashe
     ''' throws, the cache stays empty with the flag True, so the next replay load retries it.
     ''' </summary>
     Public Sub ОчиститьКешОбщихКартинок()
+        ОсвободитьКартинки(PictureCasher)
         PictureCasher.Clear()
         PictureCasherEmpty = True
         ЗаписатьОбщиеКартинкиВКеш()
+    End Sub
+
+    Private Sub ОсвободитьКартинки(cache As Dictionary(Of String, Bitmap))
+        For Each bmp In cache.Values
+            bmp?.Dispose()
+        Next
     End Sub
 End Module
