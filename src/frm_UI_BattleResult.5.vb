@@ -45,13 +45,14 @@ Partial Public Class frm_UI_BattleResult
 #Region "Картинка из двух чёрных линий и жёлтого текста"
         'Рисуем два чёрных прямоугольника и жёлтую надпись:
 
-        Dim Картинка2ЧернЛинии As Bitmap = New Bitmap(Клиппинг.FromSource("ui_commonResult_two_black_lines.png", False))
+        Dim Картинка2ЧернЛинии As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_commonResult_two_black_lines.png", False))
         Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
             Using ert As New Bitmap(Картинка2ЧернЛинии)
                 ' The strip is drawn 80 px wider than the bitmap. Whatever falls past the right
                 ' edge is clipped.
                 g.DrawImage(ert, 0, 10, ШиринаФона + 80, 31)
             End Using
+            Картинка2ЧернЛинии.Dispose()
         End Using
 
 #End Region
@@ -68,13 +69,14 @@ Partial Public Class frm_UI_BattleResult
 
         If Not надоЛиРисоватьЛинию Then
 #Region "Рисуем иконки сау"
-            Dim BmpИконаСАУ As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_sau_ally.png", False))
+            Dim BmpИконаСАУ As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_sau_ally.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(BmpИконаСАУ)
                     ' DrawImage takes width before height, so icons come out 26 wide and 33 tall.
                     ' Each class uses its own Y (7 to 12) so the icons line up visually.
                     g.DrawImage(ert, ОткудаНачинатьКриво, 12, ВысотаИконки, ШиринаИконки)
                 End Using
+                BmpИконаСАУ.Dispose()
             End Using
 
             ' The count starts 25 px right of the icon's left edge. It is drawn in black at -1 and
@@ -90,11 +92,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки лт"
-            Dim БмпЭмблемаЛТ As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_lt_ally.png", False))
+            Dim БмпЭмблемаЛТ As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_lt_ally.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаЛТ)
                     g.DrawImage(ert, ОткудаНачинатьКриво, 11, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаЛТ.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -107,11 +110,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки пт"
-            Dim БмпЭмблемаПТ As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_pt_ally.png", False))
+            Dim БмпЭмблемаПТ As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_pt_ally.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаПТ)
                     g.DrawImage(ert, ОткудаНачинатьКриво, 11, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаПТ.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -125,11 +129,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки ст"
-            Dim БмпЭмблемаСТ As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_st_ally.png", False))
+            Dim БмпЭмблемаСТ As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_st_ally.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаСТ)
                     g.DrawImage(ert, ОткудаНачинатьКриво, 10, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаСТ.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -142,11 +147,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки тт"
-            Dim БмпЭмблемаТТ As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_tt_ally.png", False))
+            Dim БмпЭмблемаТТ As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_tt_ally.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаТТ)
                     g.DrawImage(ert, ОткудаНачинатьКриво - 5, 7, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаТТ.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -162,11 +168,12 @@ Partial Public Class frm_UI_BattleResult
             ' Before this, the enemy side restarts at five eighths of the width minus 25 (116*5-25
             ' = 555 for a 930 strip). It then runs in mirror order тт, ст, пт, лт, сау, so both
             ' heavy classes sit nearest the centre.
-            Dim БмпЭмблемаТТ0 As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_tt_enemy.png", False))
+            Dim БмпЭмблемаТТ0 As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_tt_enemy.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаТТ0)
                     g.DrawImage(ert, ОткудаНачинатьКриво - 5, 7, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаТТ0.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -180,11 +187,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки ст"
-            Dim БмпЭмблемаСТ0 As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_st_enemy.png", False))
+            Dim БмпЭмблемаСТ0 As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_st_enemy.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаСТ0)
                     g.DrawImage(ert, ОткудаНачинатьКриво, 10, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаСТ0.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -197,11 +205,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки пт"
-            Dim БмпЭмблемаПТ0 As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_pt_enemy.png", False))
+            Dim БмпЭмблемаПТ0 As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_pt_enemy.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаПТ0)
                     g.DrawImage(ert, ОткудаНачинатьКриво, 11, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаПТ0.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -214,11 +223,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки лт"
-            Dim БмпЭмблемаЛТ0 As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_lt_enemy.png", False))
+            Dim БмпЭмблемаЛТ0 As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_lt_enemy.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(БмпЭмблемаЛТ0)
                     g.DrawImage(ert, ОткудаНачинатьКриво, 11, ВысотаИконки, ШиринаИконки)
                 End Using
+                БмпЭмблемаЛТ0.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -231,11 +241,12 @@ Partial Public Class frm_UI_BattleResult
 #End Region
 
 #Region "Рисуем иконки сау"
-            Dim BmpИконаСАУ0 As Bitmap = New Bitmap(Клиппинг.FromSource("ui_battleResult_veh_sau_enemy.png", False))
+            Dim BmpИконаСАУ0 As Bitmap = КопияКартинки(Клиппинг.FromSource("ui_battleResult_veh_sau_enemy.png", False))
             Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                 Using ert As New Bitmap(BmpИконаСАУ0)
                     g.DrawImage(ert, ОткудаНачинатьКриво, 12, ВысотаИконки, ШиринаИконки)
                 End Using
+                BmpИконаСАУ0.Dispose()
             End Using
 
             stolbOtsupa = ОткудаНачинатьКриво + ШиринаШагаПоПлюсикам
@@ -266,23 +277,25 @@ Partial Public Class frm_UI_BattleResult
             If Проценты1 > Проценты2 Then
                 ЧисловойСчётВероятно = ""
                 Dim КлипнутаяКарта3 As Bitmap
-                КлипнутаяКарта3 = New Bitmap(Клиппинг.FromSource("ui_battleResult_win_to_ally.png", False))
+                КлипнутаяКарта3 = КопияКартинки(Клиппинг.FromSource("ui_battleResult_win_to_ally.png", False))
                 Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                     Using ert As New Bitmap(КлипнутаяКарта3)
                         ' The banner position is a fixed pixel value and does not follow
                         ' ШиринаФона.
                         g.DrawImage(ert, 477, 11, КлипнутаяКарта3.Width, 29)
                     End Using
+                    КлипнутаяКарта3.Dispose()
                 End Using
             ElseIf Проценты1 < Проценты2 Then
                 ЧисловойСчётВероятно = ""
                 Dim КлипнутаяКарта3 As Bitmap
-                КлипнутаяКарта3 = New Bitmap(Клиппинг.FromSource("ui_battleResult_win_to_enemy.png", False))
+                КлипнутаяКарта3 = КопияКартинки(Клиппинг.FromSource("ui_battleResult_win_to_enemy.png", False))
 
                 Using g As Graphics = Graphics.FromImage(БольшаяКартинка)
                     Using ert As New Bitmap(КлипнутаяКарта3)
                         g.DrawImage(ert, 583, 11, КлипнутаяКарта3.Width, 29)
                     End Using
+                    КлипнутаяКарта3.Dispose()
                 End Using
             End If
             Dim РазмерЧуток As SizeF = Рисовалка.MeasureString(ЧисловойСчётВероятно, Hum3)
@@ -344,6 +357,14 @@ Partial Public Class frm_UI_BattleResult
         Рисовалка.DrawString(Надпись1, Hum, Красн, ТочкаНачалаХ1, ТочкаНачалаY)
 
 #End Region
+        Рисовалка.Dispose()
+        Shadow.Dispose()
+        Зел.Dispose()
+        Красн.Dispose()
+        Hum.Dispose()
+        Hum1.Dispose()
+        Hum2.Dispose()
+        Hum3.Dispose()
         PictureBox_TopLine.Image = БольшаяКартинка
         Me.PictureBox_TopLine.Image = БольшаяКартинка
         Dim ХочуНадоВПиксели As New Size
@@ -358,5 +379,11 @@ Partial Public Class frm_UI_BattleResult
         PictureBox_TopLine.Location = ЖелаемоеМестоУлитки '  Новая  была Локация
 
     End Sub
+
+    Private Shared Function КопияКартинки(Исходная As Image) As Bitmap
+        Using Исходная
+            Return New Bitmap(Исходная)
+        End Using
+    End Function
 #End Region
 End Class
