@@ -57,14 +57,17 @@ Partial Public Class frm_UI_BattleResult
             Dim assistFull As Integer = ThisReplay.Arena.Gamers(gamerID).Result.ПереданоУронаПоГусле + ThisReplay.Arena.Gamers(gamerID).Result.ПереданоУронаПоЗасвету + ThisReplay.Arena.Gamers(gamerID).Result.ПереданоУронаПоСтану
             Dim baffFont As New Font(DataGridView1.Font, FontStyle.Regular)
             If isAlive Then
+                baffFont.Dispose()
                 baffFont = New Font(DataGridView1.Font, FontStyle.Bold)
             End If
             ' The name is fitted using the same font the row will use: bold for players who are
             ' alive, regular otherwise.
             Dim shortNickname As String = УместитьИмя_парсер2021(nickName, If(isRealNameForShow, "", clan), ширинаИмени, baffFont)
+            baffFont.Dispose()
             ' This is the blank 17×21 default. It stays blank when the vehicle class matches none
             ' of the five cases, and that vehicle is not counted in any class total.
             Dim bmp2 As New Bitmap(17, 21)
+            Dim bmp2Blank As Bitmap = bmp2
 
             'картинка звания
             Dim flagSource As String = "flag_" & ThisReplay.Arena.Gamers(gamerID).Vehicles(knickName).Prefs.НацияМашины & ".jpg"
@@ -132,7 +135,9 @@ Partial Public Class frm_UI_BattleResult
                 ' The ally picture is laid out right to left: the flag sits at x=74 of the 100×21
                 ' image and the contour and class icon sit at the left. The enemy picture uses the
                 ' mirrored layout.
-                Graphics.FromImage(outFlag).DrawImage(flag2, 74, verticalCorrector, flag2.Width, flag2.Height)
+                Using gFlag As Graphics = Graphics.FromImage(outFlag)
+                    gFlag.DrawImage(flag2, 74, verticalCorrector, flag2.Width, flag2.Height)
+                End Using
                 'наносим иконку контура на флаг
                 If nfContour Then 'если контурная иконка была
                     Using g As Graphics = Graphics.FromImage(outFlag)
@@ -153,6 +158,7 @@ Partial Public Class frm_UI_BattleResult
                 'найдем координату Х, для которой строка будет вписана по центру табличной ячейки
                 Dim xa As Integer = 32 - (q.Width / 2)
                 lvlGraph.DrawString(nlvl, fontCountToHealBadge, fontBrush, xa, 6)
+                lvlGraph.Dispose()
                 'а и, разумеется, рисуем анонимку (если есть)
                 If ThisReplay.Arena.RollPrefs.ВБоюЕстьАнонимы Then
                     If ThisReplay.Arena.Gamers(gamerID).АнонимныйНикВлючен Then
@@ -160,7 +166,11 @@ Partial Public Class frm_UI_BattleResult
                         Dim ananim_B As New Bitmap(gb.FromSource("ui_battleResult_anonim.png", nf)) 'грузим иконку
                         ' The anonymous icon is drawn only if its file loaded. The anonim_1 flag
                         ' is set in either case.
-                        If nf Then System.Drawing.Graphics.FromImage(outFlag).DrawImage(ananim_B, 55, 8, ananim_B.Width, ananim_B.Height) 'и рисуем, если она есть
+                        If nf Then 'и рисуем, если она есть
+                            Using gAnonim As Graphics = System.Drawing.Graphics.FromImage(outFlag)
+                                gAnonim.DrawImage(ananim_B, 55, 8, ananim_B.Width, ananim_B.Height)
+                            End Using
+                        End If
                     End If
                 End If
                 'так-с. Получилась у нас итоговая картинка. Рисуем её.
@@ -257,7 +267,9 @@ Partial Public Class frm_UI_BattleResult
                 End Select
                 'Наносим флаг на итоговую картинку
                 Dim outFlag As New Bitmap(100, 21)
-                Graphics.FromImage(outFlag).DrawImage(flag2, 0, verticalCorrector, flag2.Width, flag2.Height)
+                Using gFlag As Graphics = Graphics.FromImage(outFlag)
+                    gFlag.DrawImage(flag2, 0, verticalCorrector, flag2.Width, flag2.Height)
+                End Using
                 'наносим иконку контура на флаг
                 If nfContour Then 'если контурная иконка была
                     Using g As Graphics = Graphics.FromImage(outFlag)
@@ -277,13 +289,18 @@ Partial Public Class frm_UI_BattleResult
                 'найдем координату Х, для которой строка будет вписана по центру табличной ячейки
                 Dim xa As Integer = 68 - (q.Width / 2)
                 lvlGraph.DrawString(nlvl, fontCountToHealBadge, fontBrush, xa, 6)
+                lvlGraph.Dispose()
 
                 'Наносим на иконку анонимку (если есть)
                 If ThisReplay.Arena.RollPrefs.ВБоюЕстьАнонимы Then
                     If ThisReplay.Arena.Gamers(gamerID).АнонимныйНикВлючен Then
                         DataGridView2.Item("anonim_2", n).Value = True
                         Dim ananim_B As New Bitmap(gb.FromSource("ui_battleResult_anonim.png", nf)) 'грузим иконку
-                        If nf Then System.Drawing.Graphics.FromImage(outFlag).DrawImage(ananim_B, 28, 8, ananim_B.Width, ananim_B.Height) 'и рисуем, если она есть
+                        If nf Then 'и рисуем, если она есть
+                            Using gAnonim As Graphics = System.Drawing.Graphics.FromImage(outFlag)
+                                gAnonim.DrawImage(ananim_B, 28, 8, ananim_B.Width, ananim_B.Height)
+                            End Using
+                        End If
                     End If
                 End If
 
@@ -331,6 +348,8 @@ Partial Public Class frm_UI_BattleResult
                     DataGridView2.Item("Vehicle2", n).Style.ForeColor = bafFontColor
                 End If
             End If
+            bmp2.Dispose()
+            bmp2Blank.Dispose()
         Next
 
         'сортируем таблицы по убыванию
@@ -419,7 +438,7 @@ Partial Public Class frm_UI_BattleResult
             Dim platoonName As String = DataGridView1.Item("platoon1", x).Value
             ' An empty platoon name gets a 1×1 placeholder instead of a load.
             platoonIcon = If(platoonName.Count > 0, gg.FromSource(platoonName, nf), New Bitmap(1, 1))
-            If nf Then
+            If nf AndAlso platoonName.Count > 0 Then
                 ' Only an icon that actually loaded is passed to СместитьИконкуВзвода for
                 ' shifting.
                 DataGridView1.Item("platoon1pic", x).Value = СместитьИконкуВзвода(platoonIcon)
@@ -431,7 +450,7 @@ Partial Public Class frm_UI_BattleResult
         For x As Integer = 0 To DataGridView2.RowCount - 1
             Dim platoonName As String = DataGridView2.Item("platoon2", x).Value
             platoonIcon2 = If(platoonName.Count > 0, gg.FromSource(platoonName, nf2), New Bitmap(1, 1))
-            If nf2 Then
+            If nf2 AndAlso platoonName.Count > 0 Then
                 DataGridView2.Item("platoon2pic", x).Value = СместитьИконкуВзвода(platoonIcon2)
             Else
                 DataGridView2.Item("platoon2pic", x).Value = platoonIcon2
