@@ -62,7 +62,7 @@ Partial Public Class frm_UI_BattleResult
 
         For i = 0 To DataGridView1.RowCount - 1
             Dim file As String = DataGridView1.Item("badge1", i).Value
-            Dim stathered As Boolean
+            Dim stathered As Boolean = False
             ' The badge cell must hold a string, because Count fails on Nothing. An empty name
             ' gives a 1x1 placeholder instead of a file load.
             Dim badge As Bitmap = If(file.Count > 0, loadTargetFile.FromSource(file, stathered), New Bitmap(1, 1))
@@ -77,7 +77,7 @@ Partial Public Class frm_UI_BattleResult
 
         For i = 0 To DataGridView2.RowCount - 1
             Dim file As String = DataGridView2.Item("badge2", i).Value
-            Dim stathered As Boolean
+            Dim stathered As Boolean = False
             Dim badge As Bitmap = If(file.Count > 0, loadTargetFile.FromSource(file, stathered), New Bitmap(1, 1))
             If stathered Then
                 DataGridView2.Item("badge2pic", i).Value = СместитьБейдж(badge)
@@ -437,6 +437,7 @@ Partial Public Class frm_UI_BattleResult
             pointAchiev -= размерПиктограммыМедали
         Next
 
+        g.Dispose()
         Picture_Achievements.Image = DrawPic
     End Sub
 #End Region
