@@ -3,7 +3,7 @@ Public Class frm_UI_ClientPaths
     Private rootGood As Integer = -1
     Private firstGood As Integer = -1
     Dim MouseOverNode As TreeNode
-    Dim clientFromNode As String
+    Dim clientFromNode As String = ""
     Dim clentVerFromNode As String
     Dim курсорНадТаблицей As Integer
     Dim NodeForExpand As String = ""
@@ -527,6 +527,8 @@ LabelTreeNodeAdd:
     Private Sub ContextMenuStrip1_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
         If clientFromNode.Count > 0 Then
             PlayreplayToolStripMenuItem.Text = "Воспроизвести текущий реплей" & vbNewLine & "в клиенте " & clentVerFromNode
+        Else
+            e.Cancel = True
         End If
     End Sub
 

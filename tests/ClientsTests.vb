@@ -108,6 +108,9 @@ Public Class ClientsTests
         Assert.Equal(2, AllMyClients.Count)
         Assert.Empty(FullMatchedClients)
         Assert.NotEmpty(source.My.MyProject.Forms.frm_UI_ClientPaths.TreeView1.Nodes)
+        ' The menu key opens the tree's menu without a right click: with no client hit it stays shut.
+        source.My.MyProject.Forms.frm_UI_ClientPaths.ContextMenuStrip1.Show(source.My.MyProject.Forms.frm_UI_ClientPaths.TreeView1, System.Drawing.Point.Empty)
+        Assert.False(source.My.MyProject.Forms.frm_UI_ClientPaths.ContextMenuStrip1.Visible)
         source.My.MyProject.Forms.frm_UI_ClientPaths.Close()
         главное.Close()
     End Sub
