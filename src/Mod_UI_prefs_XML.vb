@@ -1,4 +1,4 @@
-Module sds
+Module Mod_UI_prefs_XML
   Public названияЭлементов_UI_prefs_XML As String()
 
   Public состояниеЧекбоксов_UI_prefs_XML(3) As Boolean
