@@ -1,6 +1,52 @@
 Partial Class Frm_ReplaysManager
     Inherits System.Windows.Forms.Form
 
+    Friend WithEvents Button_Save As Button
+    Friend WithEvents Button_Load As Button
+    Friend WithEvents Label_IndexSize As Label
+    Friend WithEvents DGV As DataGridView
+    Friend WithEvents Button_Filter As Button
+    Friend WithEvents Button_NoFilter As Button
+    Friend WithEvents Button_Open As Button
+    Friend WithEvents Button_FilterMinus As Button
+    Friend WithEvents TreeView1 As TreeView
+    Friend WithEvents BW_loadCollection As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Timer_Loading As Timer
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents Label_ПоказаноСтрок As Label
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabPage_MyCollection As TabPage
+    Friend WithEvents TabPage_Fafourites As TabPage
+    Friend WithEvents CheckBox_Гусли As CheckBox
+    Friend WithEvents CheckBox_Урон As CheckBox
+    Friend WithEvents CheckBox_Фраги As CheckBox
+    Friend WithEvents CheckBox_Год As CheckBox
+    Friend WithEvents CheckBox_Месяц As CheckBox
+    Friend WithEvents CheckBox_День As CheckBox
+    Friend WithEvents CheckBox_Дата As CheckBox
+    Friend WithEvents CheckBox_Сервер As CheckBox
+    Friend WithEvents CheckBox_Нация As CheckBox
+    Friend WithEvents CheckBox_Уровень As CheckBox
+    Friend WithEvents CheckBox_Тип As CheckBox
+    Friend WithEvents CheckBox_Машина As CheckBox
+    Friend WithEvents CheckBox_Карта As CheckBox
+    Friend WithEvents CheckBox_Счёт As CheckBox
+    Friend WithEvents CheckBox_Время As CheckBox
+    Friend WithEvents CheckBox_Результат As CheckBox
+    Friend WithEvents CheckBox_ВидБоя As CheckBox
+    Friend WithEvents CheckBox_Режим As CheckBox
+    Friend WithEvents CheckBox_УровеньБоя As CheckBox
+    Friend WithEvents CheckBox_КластерСервера As CheckBox
+    Friend WithEvents CheckBox_Клан As CheckBox
+    Friend WithEvents CheckBox_КластерИгрока As CheckBox
+    Friend WithEvents CheckBox_Игрок As CheckBox
+    Friend WithEvents GroupBox7 As GroupBox
+    Friend WithEvents GroupBox6 As GroupBox
+    Friend WithEvents CheckBox_Классность As CheckBox
+    Friend WithEvents CheckBox_Отметка As CheckBox
+    Friend WithEvents CheckBox_Засвечено As CheckBox
+    Friend WithEvents CheckBox_Опыт As CheckBox
+    Friend WithEvents CheckBox_Слентой As CheckBox
     Friend WithEvents CheckBox_ЧистыйОпыт As CheckBox
     Friend WithEvents CheckBox_Доход As CheckBox
     Friend WithEvents CheckBox_Наград As CheckBox
