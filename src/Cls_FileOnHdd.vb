@@ -11,7 +11,7 @@ Public Class Cls_WR_FileOnHdd
     Public Property FileNameForRename As String = ""
     Public Property FilePathForResort As String = ""
 
-    Public Property JasonPart As String = ""
+    Public Property JsonPart As String = ""
 
     Public Property ЭтотФайл_Реплей As Boolean = False
     Public Property РасширениеРеплея As String = ""

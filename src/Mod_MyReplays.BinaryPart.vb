@@ -19,14 +19,14 @@ Partial Module Mod_MyReplays
     Private Sub DecryptBinaryDataBlock()
         If Not библиотекиНаМесте Then If НеВсеБиблиотекиНаМесте() Then Throw New ArgumentException("Some library not found!")
 
-        Dim biriaDllPath = Path.Combine(GlobalPref.LibsPath, "BinaryExtractor.dll")
-        Dim biriaAssembly As [Assembly] = Nothing
+        Dim extractorDllPath = Path.Combine(GlobalPref.LibsPath, "BinaryExtractor.dll")
+        Dim extractorAssembly As [Assembly] = Nothing
         Try
-            biriaAssembly = [Assembly].LoadFrom(biriaDllPath)
+            extractorAssembly = [Assembly].LoadFrom(extractorDllPath)
         Catch ex As FileNotFoundException
 
         End Try
-        Dim extractorClassType = biriaAssembly.GetType("BinaryExtractor.Cls_Extractor")
+        Dim extractorClassType = extractorAssembly.GetType("BinaryExtractor.Cls_Extractor")
         Dim extractor = Activator.CreateInstance(extractorClassType)
         Dim DecryptedDataBlockMethod = extractorClassType.GetMethod("GetDecryptedData")
         Dim Слова() As Object = {decryptKey, ThisReplay.BinaryPart.SourceDataBlock}

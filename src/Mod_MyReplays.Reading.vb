@@ -107,7 +107,7 @@ Partial Module Mod_MyReplays
                 файл.BlocksText.Add(текст)
                 ThisReplay.JsonStrings.Add(текст)
             Next
-            файл.JasonPart = String.Join("", ThisReplay.JsonStrings)
+            файл.JsonPart = String.Join("", ThisReplay.JsonStrings)
             файл.ThisIsReplay = True
             файл.ЭтотФайл_Реплей = True
             файл.IsFullReplay = файл.BlocksCounter > 1
