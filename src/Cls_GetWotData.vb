@@ -307,7 +307,7 @@ Public Class Cls_GetWotData
 
         ' The cells of this "|" list follow the order of версииКлиентаИгры, so each map's list
         ' needs one cell per client version.
-        Dim аUgol() As String = Split(списокВерсийКарт(res), "|")
+        Dim углыПоВерсиям() As String = Split(списокВерсийКарт(res), "|")
 
         ' Only an exact match counts here; there is no rounding to a nearby version.
         res = списокВерсийИгры.IndexOf(версияКлиента)
@@ -317,7 +317,7 @@ Public Class Cls_GetWotData
 
         'пришли сюда? Тогда мы получили номер повёрнутого минимира.
         'Собираем имя файла и возвращаем наверх
-        Dim uglov As String = аUgol(res)
+        Dim uglov As String = углыПоВерсиям(res)
         ' An empty cell means the file name is the bare map code. Otherwise "_v" and the cell are
         ' appended. No extension is added.
         If uglov <> "" Then uglov = "_v" & uglov

@@ -105,14 +105,14 @@ Public Class Cls_WorkWithClients
 
 		Dim countArr = arrPaths.Count
 
-		Dim arrTекКлиентских As New ArrayList
-		arrTекКлиентских.AddRange(ПроверитьДобавитьТекущийКлиент_2019())
+		Dim arrТекКлиентских As New ArrayList
+		arrТекКлиентских.AddRange(ПроверитьДобавитьТекущийКлиент_2019())
 
-		Select Case arrTекКлиентских.Count
+		Select Case arrТекКлиентских.Count
 			Case 1
 				' This comparison is case-sensitive.
-				If arrPaths.IndexOf(arrTекКлиентских(0)) = -1 Then
-					arrPaths.Add(arrTекКлиентских(0))
+				If arrPaths.IndexOf(arrТекКлиентских(0)) = -1 Then
+					arrPaths.Add(arrТекКлиентских(0))
 				End If
 			Case 2
 				Dim arrPLC As New List(Of String)
@@ -123,9 +123,9 @@ Public Class Cls_WorkWithClients
 
 				' The client folder is added only if neither it nor its parent is already listed,
 				' ignoring case.
-				If arrPLC.IndexOf(LCase(arrTекКлиентских(0))) = -1 Then
-					If arrPLC.IndexOf(LCase(arrTекКлиентских(1))) = -1 Then
-						arrPaths.Add(arrTекКлиентских(1))
+				If arrPLC.IndexOf(LCase(arrТекКлиентских(0))) = -1 Then
+					If arrPLC.IndexOf(LCase(arrТекКлиентских(1))) = -1 Then
+						arrPaths.Add(arrТекКлиентских(1))
 					End If
 				End If
 		End Select

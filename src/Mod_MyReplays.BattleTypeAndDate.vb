@@ -261,10 +261,10 @@ Partial Module Mod_MyReplays
         Dim обработанныеКоманды As New List(Of String)
 
         If ThisReplay.Arena.RollPrefs.ВБоюЕстьСменаМашин = False Then
-            For Each сountedVehicleKey In ReplayObjects(0).Словари("vehicles").Словари.Keys
-                If ReplayObjects(0).Словари("vehicles").Словари(сountedVehicleKey).ПеречисленияПростые.ContainsKey("bobInfo") Then
-                    Dim bobInfoValue As String = ReplayObjects(0).Словари("vehicles").Словари(сountedVehicleKey).ПеречисленияПростые("bobInfo")(0)
-                    Dim teamId As String = ReplayObjects(0).Словари("vehicles").Словари(сountedVehicleKey).Кортежи("team")
+            For Each countedVehicleKey In ReplayObjects(0).Словари("vehicles").Словари.Keys
+                If ReplayObjects(0).Словари("vehicles").Словари(countedVehicleKey).ПеречисленияПростые.ContainsKey("bobInfo") Then
+                    Dim bobInfoValue As String = ReplayObjects(0).Словари("vehicles").Словари(countedVehicleKey).ПеречисленияПростые("bobInfo")(0)
+                    Dim teamId As String = ReplayObjects(0).Словари("vehicles").Словари(countedVehicleKey).Кортежи("team")
 
 
                     ' A team first seen here is added but not yet counted as processed. It is

@@ -24,13 +24,13 @@ Partial Module Mod_MyReplays
 
         ' Slots 0..100 hold one counter per destruction cause. Causes must stay within that range,
         ' and -1 means the vehicle survived and is not counted.
-        Dim УничтоженієшлиПо(100) As Integer
+        Dim УничтоженоПоПричинам(100) As Integer
         Dim Макс = 0
         For Each ИД In ThisReplay.Arena.Gamers.Keys
             ' Only the first vehicle of each gamer is examined.
             Dim ВБоюМашины = ThisReplay.Arena.Gamers(ИД).GetVehiclesFirstKey
             Dim НомерПричины = ThisReplay.Arena.Gamers(ИД).Vehicles(ВБоюМашины).Results.ПричинаУничтожения
-            If НомерПричины > -1 Then УничтоженієшлиПо(НомерПричины) += 1
+            If НомерПричины > -1 Then УничтоженоПоПричинам(НомерПричины) += 1
             If Макс < НомерПричины Then Макс = НомерПричины
         Next
 
@@ -39,11 +39,11 @@ Partial Module Mod_MyReplays
         ' string.
         Dim СписокУничтоженипоПричинам = ""
         For i = 0 To Макс
-            If УничтоженієшлиПо(i) > 0 Then
+            If УничтоженоПоПричинам(i) > 0 Then
                 ' This counts characters, so the separator goes only between entries and never
                 ' before the first one.
                 If СписокУничтоженипоПричинам.Count > 0 Then СписокУничтоженипоПричинам &= "_"
-                СписокУничтоженипоПричинам &= "" & i & "x" & УничтоженієшлиПо(i)
+                СписокУничтоженипоПричинам &= "" & i & "x" & УничтоженоПоПричинам(i)
             End If
         Next
 
@@ -231,18 +231,18 @@ Partial Module Mod_MyReplays
 
                 ' "-1" means survived. When vehicles are switched during the battle, the cause is
                 ' never read, so every gamer counts as a survivor.
-                Dim ПричинаУничтожениeТехники = "-1"
+                Dim ПричинаУничтоженияТехники = "-1"
                 If Not ThisReplay.Arena.RollPrefs.ВБоюЕстьСменаМашин Then
                     ' With several vehicles, the last key enumerated decides the cause.
                     For Each num In .Vehicles.Keys
-                        ПричинаУничтожениeТехники = CStr(.Vehicles(num).Results.ПричинаУничтожения)
+                        ПричинаУничтоженияТехники = CStr(.Vehicles(num).Results.ПричинаУничтожения)
                     Next
                 End If
                 Dim team = .Tags("team")
                 Dim Su = ThisReplay.RollResult.TeamsResult.ContainsKey(team)
                 If Not Su Then
                     Dim litleTeam As New TeamResult
-                    If ПричинаУничтожениeТехники = "-1" Then
+                    If ПричинаУничтоженияТехники = "-1" Then
                         litleTeam.ВыжившихБойцов += 1
                     End If
                     litleTeam.НанесеноУрона += НанесеноУрона
@@ -252,7 +252,7 @@ Partial Module Mod_MyReplays
                 Else
                     If Su = True Then
                         ThisReplay.RollResult.TeamsResult(team).ВсегоБойцов += 1
-                        If ПричинаУничтожениeТехники = "-1" Then
+                        If ПричинаУничтоженияТехники = "-1" Then
                             ThisReplay.RollResult.TeamsResult(team).ВыжившихБойцов += 1
                         End If
                         ThisReplay.RollResult.TeamsResult(team).НанесеноУрона += НанесеноУрона

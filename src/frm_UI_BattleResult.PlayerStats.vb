@@ -488,8 +488,8 @@ Partial Public Class frm_UI_BattleResult
                         Case False
                             LinkLabel1.Text = ""
                         Case True
-                            Dim ccылkaнaKtts As String = Mod_MyReplays.ThisReplay.Arena.Gamers(выбранныйВТаблице_BattleID).WebResourses.Ktts
-                            If ccылkaнaKtts <> "" Then
+                            Dim ссылкаНаКттс As String = Mod_MyReplays.ThisReplay.Arena.Gamers(выбранныйВТаблице_BattleID).WebResourses.Ktts
+                            If ссылкаНаКттс <> "" Then
                                 Dim nicName As String = Mod_MyReplays.ThisReplay.Arena.Gamers(выбранныйВТаблице_BattleID).Name
                                 Dim nicName_Name As String = nicName
                                 Dim nicName_NickName As String = .NickName
@@ -528,7 +528,7 @@ Partial Public Class frm_UI_BattleResult
                                             End Select
                                         End If
                                 End Select
-                                ссылкаНаСайтКттс = $"{ccылkaнaKtts}{nicName_NickName}"
+                                ссылкаНаСайтКттс = $"{ссылкаНаКттс}{nicName_NickName}"
                                 ' The profile nickname is added on a second line only when it
                                 ' differs from the replay name. For example, a profile "Tanker" on
                                 ' eu gives "Tanker_EU", which matches a replay name "Tanker_EU",

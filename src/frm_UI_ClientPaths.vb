@@ -48,7 +48,7 @@ Public Class frm_UI_ClientPaths
             frm_UI_ColorLegend.Close()
         End If
 
-        CохранитьПутивФайл()
+        СохранитьПутиВФайл()
 
         frm_UI_Main.Show()
         РазместитьДругуюФормуПоЦентруМоей(frm_UI_Main, Me)
@@ -133,7 +133,7 @@ Public Class frm_UI_ClientPaths
 
         ' Saving and rebuilding happen only when at least one new row was added.
         If error1 Then
-            CохранитьПутивФайл()
+            СохранитьПутиВФайл()
             НайтиКлиентыИгры()
             ПостроитьДрево()
         End If
@@ -177,7 +177,7 @@ Public Class frm_UI_ClientPaths
     ''' Paths are joined with "|" and no trailing separator. ЗагрузитьПутиИзФайла splits on the same
     ''' character.
     ''' </summary>
-    Sub CохранитьПутивФайл()
+    Sub СохранитьПутиВФайл()
         Dim strpath As String = ""
         Dim max As Integer = DataGridView1.RowCount - 1
 
@@ -446,7 +446,7 @@ LabelTreeNodeAdd:
         ' Mono's grid also removes its rows while the closed window is disposed, after FormClosing
         ' has saved the list; saving then would empty the list file.
         If Disposing Then Exit Sub
-        CохранитьПутивФайл()
+        СохранитьПутиВФайл()
         НайтиКлиентыИгры()
         ПостроитьДрево()
     End Sub
