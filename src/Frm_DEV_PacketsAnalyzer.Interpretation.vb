@@ -87,19 +87,19 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                         ' Unprintable bytes become a space so the character line keeps its
                         ' alignment.
                         If Not Char.IsLetterOrDigit(NewV) And Not Char.IsPunctuation(NewV) And Not Char.IsSymbol(NewV) Then NewV = " " 'если символ не символ
-                        Dim sdd = NewV.ToString
+                        Dim символСОтступом = NewV.ToString
                         ' Each character is padded to the width of its row number plus one space,
                         ' so it sits under that number in the viewer. For example, row 123 gives
                         ' "123 ", which is 4 characters, so the character gets 3 spaces.
                         Select Case y 'добавляем пробелов чтобы длины строк вычитываемых знаков в окошке выравнивались
-                            Case Is > 99999 : sdd += "      "
-                            Case Is > 9999 : sdd += "     "
-                            Case Is > 999 : sdd += "    "
-                            Case Is > 99 : sdd += "   "
-                            Case Is > 9 : sdd += "  "
-                            Case Else : sdd += " "
+                            Case Is > 99999 : символСОтступом += "      "
+                            Case Is > 9999 : символСОтступом += "     "
+                            Case Is > 999 : символСОтступом += "    "
+                            Case Is > 99 : символСОтступом += "   "
+                            Case Is > 9 : символСОтступом += "  "
+                            Case Else : символСОтступом += " "
                         End Select
-                        СписокЗнаковASCII.Add(sdd)
+                        СписокЗнаковASCII.Add(символСОтступом)
                         СписокНомеровСтрок.Add(y)
                 End Select
             End If
@@ -108,13 +108,13 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
         ' The viewer's first line lists the row numbers and its second line lists the padded
         ' characters under them.
         If tip = "char" And CheckBox_ShowCharsForm.Checked = True Then 'показываем конкатенированные в строку расшифрованные символы
-            Dim cfg1 As String = ""
-            Dim cfg2 As String = ""
+            Dim строкаНомеров As String = ""
+            Dim строкаСимволов As String = ""
             For x = 0 To СписокЗнаковASCII.Count - 1
-                cfg1 &= СписокНомеровСтрок(x) & " "
-                cfg2 &= СписокЗнаковASCII(x)
+                строкаНомеров &= СписокНомеровСтрок(x) & " "
+                строкаСимволов &= СписокЗнаковASCII(x)
             Next
-            Frm_DEV_PacketCharsViewer.RichTextBox1.Text = cfg1 & vbNewLine & cfg2
+            Frm_DEV_PacketCharsViewer.RichTextBox1.Text = строкаНомеров & vbNewLine & строкаСимволов
             Frm_DEV_PacketCharsViewer.Text = "Просмотр найденных символов"
             Frm_DEV_PacketCharsViewer.Show()
         End If
@@ -348,16 +348,16 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
 
     Public Sub ПоказатьСообщениеЧата()
         If RePaColl.Loaded_Packet.Type <> 35 Then Exit Sub
-        Dim Sello As String = ""
+        Dim байтыЧата As String = ""
         Dim Chars As String
         ' The chat text starts at byte 12 and leaves out the last byte. Each byte is written as a
         ' decimal number, separated by apostrophes, for example 72'105, before it goes to
         ' IntToString.
         For x = 12 To RePaColl.Loaded_Packet.CurrentPacket.Count - 2
-            If Sello <> "" Then Sello &= "'"
-            Sello &= CStr(RePaColl.Loaded_Packet.CurrentPacket(x))
+            If байтыЧата <> "" Then байтыЧата &= "'"
+            байтыЧата &= CStr(RePaColl.Loaded_Packet.CurrentPacket(x))
         Next
-        Chars = IntToString(Sello)
+        Chars = IntToString(байтыЧата)
         Frm_DEV_PacketCharsViewer.RichTextBox1.Text = Chars
         Frm_DEV_PacketCharsViewer.Text = "Просмотр сообщения чата"
         Frm_DEV_PacketCharsViewer.Show()
@@ -380,19 +380,19 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
     ''' 28. A length of 0 reads nothing and returns pos+1.
     ''' </summary>
     Public Function НайтиНикИзЭтойПозиции(pos As Integer) As Integer
-        Dim pAMr As Integer = pos + 1
-        Dim aMr As Integer = pAMr + 1
-        Dim nAme As Integer
-        Dim SelloZarabotnoe As Integer = VirTable.Rows(pos).Item(1) 'получаем len
+        Dim первыйСимвол As Integer = pos + 1
+        Dim строкаНика As Integer = первыйСимвол + 1
+        Dim строка As Integer
+        Dim длинаНика As Integer = VirTable.Rows(pos).Item(1) 'получаем len
         Dim Ник As String = "" 'заготовка для ника
-        VirTable.Rows(pos).Item(4) = "Длина ника = " & SelloZarabotnoe
-        VirTable.Rows(pAMr).Item(4) = "автор реплея"
-        For nAme = pAMr To pos + SelloZarabotnoe 'тут получаем ник
-            VirTable.Rows(nAme).Item(2) = "Char" 'указываем как читаем - в тип char, а не дефолтный этот ваш uint64 или хз кто он, сингл, что ли
-            Ник &= ПолучитьИзЭтойСтроки_Char(nAme).ToString 'парсим символ
+        VirTable.Rows(pos).Item(4) = "Длина ника = " & длинаНика
+        VirTable.Rows(первыйСимвол).Item(4) = "автор реплея"
+        For строка = первыйСимвол To pos + длинаНика 'тут получаем ник
+            VirTable.Rows(строка).Item(2) = "Char" 'указываем как читаем - в тип char, а не дефолтный этот ваш uint64 или хз кто он, сингл, что ли
+            Ник &= ПолучитьИзЭтойСтроки_Char(строка).ToString 'парсим символ
         Next
-        VirTable.Rows(aMr).Item(4) = Ник
-        Return nAme
+        VirTable.Rows(строкаНика).Item(4) = Ник
+        Return строка
     End Function
 
     ''' <summary>
@@ -413,12 +413,12 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                 startPoint = NickEnd
             Case RReplayVerionNum > 1070000000000000 'если реплей современный, то там в начале пакетов 0 ещё и ИД боя тоже зашит, его читать
                 Dim NickEnd = НайтиНикИзЭтойПозиции(22)
-                Dim SelloZarabotnoe As Integer = VirTable.Rows(NickEnd).Item(1) 'получаем длину ИД
+                Dim длинаИД As Integer = VirTable.Rows(NickEnd).Item(1) 'получаем длину ИД
                 Dim ИДечка As String = "" 'заготовка для ИД
-                VirTable.Rows(NickEnd).Item(4) = $"Длина ID = {SelloZarabotnoe}"
+                VirTable.Rows(NickEnd).Item(4) = $"Длина ID = {длинаИД}"
                 VirTable.Rows(NickEnd + 1).Item(4) = "battleID"
                 VirTable.Rows(NickEnd + 2).Item(4) = "автора реплея"
-                For x = NickEnd + 1 To NickEnd + SelloZarabotnoe 'тут получаем ИД
+                For x = NickEnd + 1 To NickEnd + длинаИД 'тут получаем ИД
                     VirTable.Rows(x).Item(2) = "Char" 'указываем как читаем - в тип char, а не дефолтный этот ваш uint64 или хз кто он, сингл, что ли
                     ИДечка &= ПолучитьИзЭтойСтроки_Char(x).ToString 'парсим символ
                 Next
@@ -426,7 +426,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                 ' The ID length sits at NickEnd and its characters at NickEnd+1 to NickEnd+length,
                 ' so the next field starts one row later. For example, NickEnd 28 with length 9
                 ' uses rows 29 to 37, and the search starts at 38.
-                NickEnd += SelloZarabotnoe + 1
+                NickEnd += длинаИД + 1
                 startPoint = NickEnd
         End Select
 
@@ -499,16 +499,16 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
             If idPoint > 0 Then
                 VirTable.Rows(idPoint).Item(4) = $"Символов: {VirTable.Rows(idPoint).Item(1)}"
                 VirTable.Rows(idPoint + 1).Item(4) = "Ник игрока"
-                Dim lnc As Integer = VirTable.Rows(idPoint).Item(1)
-                ' wfw is the last nick row. The UInt16 vehicle code is read one row further on, at
-                ' wfw+2, and its description is written at wfw+3.
-                Dim wfw As Integer = idPoint + lnc
+                Dim длинаНика As Integer = VirTable.Rows(idPoint).Item(1)
+                ' конецНика is the last nick row. The UInt16 vehicle code is read one row further on, at
+                ' конецНика+2, and its description is written at конецНика+3.
+                Dim конецНика As Integer = idPoint + длинаНика
                 ' The nick and the vehicle rows after it have to fit inside the packet before they are marked.
-                If wfw + 3 < RePaColl.Loaded_Packet.CurrentPacketLen Then
-                    For x = idPoint + 1 To wfw : VirTable.Rows(x).Item(2) = "Char" : Next
-                    VirTable.Rows(wfw + 2).Item(2) = "UInt16"
-                    VirTable.Rows(wfw + 2).Item(4) = "VehID"
-                    Dim vehTypeCompDescr As UInt16 = ИнтерпретироватьКак_UInt16(wfw + 2)
+                If конецНика + 3 < RePaColl.Loaded_Packet.CurrentPacketLen Then
+                    For x = idPoint + 1 To конецНика : VirTable.Rows(x).Item(2) = "Char" : Next
+                    VirTable.Rows(конецНика + 2).Item(2) = "UInt16"
+                    VirTable.Rows(конецНика + 2).Item(4) = "VehID"
+                    Dim vehTypeCompDescr As UInt16 = ИнтерпретироватьКак_UInt16(конецНика + 2)
 
                     Dim cls_WotValues As New Cls_GetWotData
                     Dim Shifr As New Cls_CompDescr
@@ -528,13 +528,13 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                         End If
                     End If
                     If infoStr = "страна@--@И@0@неизвестно@неизвестно" Then
-                        VirTable.Rows(wfw + 3).Item(4) = "Unknown vehicle"
+                        VirTable.Rows(конецНика + 3).Item(4) = "Unknown vehicle"
                     Else
-                        Dim ttttant = Split(infoStr, "@")
+                        Dim поля = Split(infoStr, "@")
                         ' Needs at least six "@" fields. The shown text is field 5, then fields 1
                         ' and 3 together, then field 0, all taken from the description string.
-                        Dim cxz As String = $"{ttttant(5)} ({ttttant(1)}{ttttant(3)} {ttttant(0)})"
-                        VirTable.Rows(wfw + 3).Item(4) = cxz
+                        Dim описаниеМашины As String = $"{поля(5)} ({поля(1)}{поля(3)} {поля(0)})"
+                        VirTable.Rows(конецНика + 3).Item(4) = описаниеМашины
                     End If
                 End If
             End If
