@@ -11,7 +11,7 @@ Partial Public Class frm_UI_BattleResult
         ' every call.
         DataGridView1.Rows.Clear()
         DataGridView2.Rows.Clear()
-        Dim bafFontColor As Color = Color.Gray
+        Dim deadColor As Color = Color.Gray
         Dim authorName = ThisReplay.Arena.Gamers(ThisReplay.Author.BattleId).Name
         Dim режимИгры As String = ThisReplay.Arena.RollPrefs.РежимИгры
 
@@ -25,28 +25,28 @@ Partial Public Class frm_UI_BattleResult
         health1 = 0 : health2 = 0
 
         ' Each font is created once per fill and shared by every row's cell style.
-        Dim baffFont_Strikeout As New Font(DataGridView1.Font, FontStyle.Strikeout)
-        Dim baffFont_Bold_Strikeout As New Font(DataGridView1.Font, FontStyle.Bold)
-        Dim baffFont_Strikeout_2 As New Font(DataGridView2.Font, FontStyle.Strikeout)
-        Dim baffFont_Bold_Strikeout_2 As New Font(DataGridView2.Font, FontStyle.Bold)
+        Dim strikeoutFont As New Font(DataGridView1.Font, FontStyle.Strikeout)
+        Dim boldFont As New Font(DataGridView1.Font, FontStyle.Bold)
+        Dim strikeoutFont_2 As New Font(DataGridView2.Font, FontStyle.Strikeout)
+        Dim boldFont_2 As New Font(DataGridView2.Font, FontStyle.Bold)
         Dim fontBrush As New SolidBrush(textColor)
         Dim fontCountToHealBadge As Font = Шрифты.Использовать_Cuprum_Bold(8)
         Dim gameplayID As String = ThisReplay.Arena.RollPrefs.GameplayID
         'Заполняем 2 таблицы - с играми команды автора и с играми вражеской команды
         For Each gamerID As String In ThisReplay.Arena.Gamers.Keys
-            Dim knickName = ThisReplay.Arena.Gamers(gamerID).GetVehiclesFirstKey
+            Dim vehicleKey = ThisReplay.Arena.Gamers(gamerID).GetVehiclesFirstKey
             'параметры игрока. Собираем в переменные для удобства чтения
-            Dim isRealNameForShow As Boolean = (ThisReplay.Arena.Gamers(gamerID).АнонимныйНикВлючен) AndAlso (Not showRealNames)
+            Dim isFakeNameForShow As Boolean = (ThisReplay.Arena.Gamers(gamerID).АнонимныйНикВлючен) AndAlso (Not showRealNames)
             Dim position As String = ThisReplay.Arena.Gamers(gamerID).ПозицияВкоманде
             Dim clan As String = ThisReplay.Arena.Gamers(gamerID).ClanAbbrev
-            Dim nickName As String = If(isRealNameForShow, ThisReplay.Arena.Gamers(gamerID).Name_fake, ThisReplay.Arena.Gamers(gamerID).Name)
-            Dim vehicleClass As String = LCase(ThisReplay.Arena.Gamers(gamerID).Vehicles(knickName).Prefs.ТипТехники)
-            Dim vehicle As String = ThisReplay.Arena.Gamers(gamerID).Vehicles(knickName).Prefs.МашинаКратко
+            Dim nickName As String = If(isFakeNameForShow, ThisReplay.Arena.Gamers(gamerID).Name_fake, ThisReplay.Arena.Gamers(gamerID).Name)
+            Dim vehicleClass As String = LCase(ThisReplay.Arena.Gamers(gamerID).Vehicles(vehicleKey).Prefs.ТипТехники)
+            Dim vehicle As String = ThisReplay.Arena.Gamers(gamerID).Vehicles(vehicleKey).Prefs.МашинаКратко
             Dim DMG As String = ThisReplay.Arena.Gamers(gamerID).Result.НанесеноУрона
             Dim XP As String = ThisReplay.Arena.Gamers(gamerID).Result.ПолученоЧистогоОпыта
             Dim team As String = ThisReplay.Arena.Gamers(gamerID).Team
             Dim IsTeamKiller As Boolean = ThisReplay.Arena.Gamers(gamerID).IsTeamKiller
-            Dim СтранаМашины As String = ThisReplay.Arena.Gamers(gamerID).Vehicles(knickName).Prefs.СтранаМашины
+            Dim СтранаМашины As String = ThisReplay.Arena.Gamers(gamerID).Vehicles(vehicleKey).Prefs.СтранаМашины
             Dim isAlive As Boolean = ThisReplay.Arena.Gamers(gamerID).IsAlive
             Dim frags As Integer = ThisReplay.Arena.Gamers(gamerID).Result.Фрагов
             Dim teammatesKilled As Integer = ThisReplay.Arena.Gamers(gamerID).Result.УничтоженоСоюзников
@@ -55,22 +55,22 @@ Partial Public Class frm_UI_BattleResult
             Dim fregs_correct As Integer = frags - teammatesKilled
             ' Assistance is the sum of three contributions: tracking, spotting and stun.
             Dim assistFull As Integer = ThisReplay.Arena.Gamers(gamerID).Result.ПереданоУронаПоГусле + ThisReplay.Arena.Gamers(gamerID).Result.ПереданоУронаПоЗасвету + ThisReplay.Arena.Gamers(gamerID).Result.ПереданоУронаПоСтану
-            Dim baffFont As New Font(DataGridView1.Font, FontStyle.Regular)
+            Dim nameFont As New Font(DataGridView1.Font, FontStyle.Regular)
             If isAlive Then
-                baffFont.Dispose()
-                baffFont = New Font(DataGridView1.Font, FontStyle.Bold)
+                nameFont.Dispose()
+                nameFont = New Font(DataGridView1.Font, FontStyle.Bold)
             End If
             ' The name is fitted using the same font the row will use: bold for players who are
             ' alive, regular otherwise.
-            Dim shortNickname As String = УместитьИмя_парсер2021(nickName, If(isRealNameForShow, "", clan), ширинаИмени, baffFont)
-            baffFont.Dispose()
+            Dim shortNickname As String = УместитьИмя_парсер2021(nickName, If(isFakeNameForShow, "", clan), ширинаИмени, nameFont)
+            nameFont.Dispose()
             ' This is the blank 17×21 default. It stays blank when the vehicle class matches none
             ' of the five cases, and that vehicle is not counted in any class total.
             Dim bmp2 As New Bitmap(17, 21)
             Dim bmp2Blank As Bitmap = bmp2
 
             'картинка звания
-            Dim flagSource As String = "flag_" & ThisReplay.Arena.Gamers(gamerID).Vehicles(knickName).Prefs.НацияМашины & ".jpg"
+            Dim flagSource As String = "flag_" & ThisReplay.Arena.Gamers(gamerID).Vehicles(vehicleKey).Prefs.НацияМашины & ".jpg"
             ' Nation flags are drawn 2 px lower. In epic mode the rank picture replaces the flag
             ' and is drawn at y=0.
             Dim verticalCorrector As Integer = 2
@@ -90,9 +90,9 @@ Partial Public Class frm_UI_BattleResult
             Dim badgeIcon As String = If(ThisReplay.Arena.Gamers(gamerID).Badge.Prefs.Count > 0, ThisReplay.Arena.Gamers(gamerID).Badge.Prefs("0").Иконка, "")
             Dim playerRank As String = ThisReplay.Arena.Gamers(gamerID).ТекущийРанг
             'Иконка контура техники
-            Dim bmp As Bitmap = gb.FromSource(ThisReplay.Arena.Gamers(gamerID).Vehicles(knickName).Prefs.ФайлКонтурИконкиМашины, nfContour)
+            Dim bmp As Bitmap = gb.FromSource(ThisReplay.Arena.Gamers(gamerID).Vehicles(vehicleKey).Prefs.ФайлКонтурИконкиМашины, nfContour)
             'уровень техники
-            Dim lvl As String = ThisReplay.Arena.Gamers(gamerID).Vehicles(knickName).Prefs.УровеньМашины
+            Dim lvl As String = ThisReplay.Arena.Gamers(gamerID).Vehicles(vehicleKey).Prefs.УровеньМашины
             ' An empty level defaults to 1 before conversion. Any other non-numeric text would
             ' make Convert.ToInt32 throw.
             If lvl = "" Then : lvl = 1 : End If
@@ -185,8 +185,8 @@ Partial Public Class frm_UI_BattleResult
                 DataGridView1.Item("Sorting", n).Style.ForeColor = textColor
                 ' This font is bold, not struck out. The stats and eff cells start as a grey "?"
                 ' placeholder.
-                DataGridView1.Item("stats", n).Style.Font = baffFont_Bold_Strikeout
-                DataGridView1.Item("eff1", n).Style.Font = baffFont_Bold_Strikeout
+                DataGridView1.Item("stats", n).Style.Font = boldFont
+                DataGridView1.Item("eff1", n).Style.Font = boldFont
                 DataGridView1.Item("stats", n).Value = "?"
                 DataGridView1.Item("eff1", n).Value = "?"
                 DataGridView1.Item("stats", n).Style.ForeColor = Color.Gray
@@ -222,15 +222,15 @@ Partial Public Class frm_UI_BattleResult
                 DataGridView1.Item("Xp", n).Value = RSet(XP, 6)
                 DataGridView1.Item("ID", n).Value = gamerID
                 DataGridView1.Item("Frags", n).Value = fregs_correct
-                DataGridView1.Item("Frags", n).Style.Font = baffFont_Bold_Strikeout
+                DataGridView1.Item("Frags", n).Style.Font = boldFont
                 ' Zero kills are painted in the background colour, which hides the number.
                 If fregs_correct = 0 Then : DataGridView1.Item("Frags", n).Style.ForeColor = back_Color : End If
                 ' Dead players are struck through and greyed, but an observer never is.
                 If (Not isAlive) And (vehicle <> "Наблюдатель") Then
-                    DataGridView1.Item("Player", n).Style.Font = baffFont_Strikeout
-                    DataGridView1.Item("Vehicle", n).Style.Font = baffFont_Strikeout
-                    DataGridView1.Item("Player", n).Style.ForeColor = bafFontColor
-                    DataGridView1.Item("Vehicle", n).Style.ForeColor = bafFontColor
+                    DataGridView1.Item("Player", n).Style.Font = strikeoutFont
+                    DataGridView1.Item("Vehicle", n).Style.Font = strikeoutFont
+                    DataGridView1.Item("Player", n).Style.ForeColor = deadColor
+                    DataGridView1.Item("Vehicle", n).Style.ForeColor = deadColor
                 End If
 
 
@@ -314,8 +314,8 @@ Partial Public Class frm_UI_BattleResult
                 DataGridView2.Item("Xp2", n).Style.ForeColor = textColor
                 DataGridView2.Item("Frags2", n).Style.ForeColor = textColor
                 DataGridView2.Item("Sorting2", n).Style.ForeColor = textColor
-                DataGridView2.Item("stats2", n).Style.Font = baffFont_Bold_Strikeout_2
-                DataGridView2.Item("eff2", n).Style.Font = baffFont_Bold_Strikeout_2
+                DataGridView2.Item("stats2", n).Style.Font = boldFont_2
+                DataGridView2.Item("eff2", n).Style.Font = boldFont_2
                 DataGridView2.Item("stats2", n).Value = "?"
                 DataGridView2.Item("eff2", n).Value = "?"
                 DataGridView2.Item("stats2", n).Style.ForeColor = Color.Gray
@@ -339,13 +339,13 @@ Partial Public Class frm_UI_BattleResult
                 DataGridView2.Item("Xp2", n).Value = RSet(XP, 6)
                 DataGridView2.Item("ID2", n).Value = gamerID
                 DataGridView2.Item("Frags2", n).Value = fregs_correct
-                DataGridView2.Item("Frags2", n).Style.Font = baffFont_Bold_Strikeout_2
+                DataGridView2.Item("Frags2", n).Style.Font = boldFont_2
                 If fregs_correct = 0 Then : DataGridView2.Item("Frags2", n).Style.ForeColor = back_Color : End If
                 If (Not isAlive) And (vehicle <> "Наблюдатель") Then
-                    DataGridView2.Item("Player2", n).Style.Font = baffFont_Strikeout_2
-                    DataGridView2.Item("Vehicle2", n).Style.Font = baffFont_Strikeout_2
-                    DataGridView2.Item("Player2", n).Style.ForeColor = bafFontColor
-                    DataGridView2.Item("Vehicle2", n).Style.ForeColor = bafFontColor
+                    DataGridView2.Item("Player2", n).Style.Font = strikeoutFont_2
+                    DataGridView2.Item("Vehicle2", n).Style.Font = strikeoutFont_2
+                    DataGridView2.Item("Player2", n).Style.ForeColor = deadColor
+                    DataGridView2.Item("Vehicle2", n).Style.ForeColor = deadColor
                 End If
             End If
             bmp2.Dispose()
@@ -354,16 +354,16 @@ Partial Public Class frm_UI_BattleResult
 
         'сортируем таблицы по убыванию
         DataGridView1.Sort(DataGridView1.Columns("Damage"), System.ComponentModel.ListSortDirection.Descending)
-        DataGridView1.Item("Damage", 0).Style.Font = baffFont_Bold_Strikeout
-        DataGridView2.Item("Damage2", 0).Style.Font = baffFont_Bold_Strikeout_2
+        DataGridView1.Item("Damage", 0).Style.Font = boldFont
+        DataGridView2.Item("Damage2", 0).Style.Font = boldFont_2
 
         DataGridView1.Sort(DataGridView1.Columns("ассистFull"), System.ComponentModel.ListSortDirection.Descending)
-        DataGridView1.Item("ассистFull", 0).Style.Font = baffFont_Bold_Strikeout
-        DataGridView2.Item("ассистFull2", 0).Style.Font = baffFont_Bold_Strikeout_2
+        DataGridView1.Item("ассистFull", 0).Style.Font = boldFont
+        DataGridView2.Item("ассистFull2", 0).Style.Font = boldFont_2
 
         DataGridView1.Sort(DataGridView1.Columns("Xp"), System.ComponentModel.ListSortDirection.Descending)
-        DataGridView1.Item("Xp", 0).Style.Font = baffFont_Bold_Strikeout
-        DataGridView2.Item("Xp2", 0).Style.Font = baffFont_Bold_Strikeout_2
+        DataGridView1.Item("Xp", 0).Style.Font = boldFont
+        DataGridView2.Item("Xp2", 0).Style.Font = boldFont_2
 
 
         DataGridView1.ClearSelection()
