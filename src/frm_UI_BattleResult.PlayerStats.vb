@@ -13,27 +13,26 @@ Partial Public Class frm_UI_BattleResult
         Dim loadTargetFile As New Cls_GetBitmap()
         Dim годРандома As Integer = Mod_MyReplays.ThisReplay.Arena.RollDate.Год
         Dim FileSource1 As String = "ui_battleResult_rangi2017.png"
-        Dim stathered As Boolean
-        Dim ranksBitmap As Bitmap = loadTargetFile.FromSource(FileSource1, stathered)
+        Dim загружено As Boolean
+        Dim ranksBitmap As Bitmap = loadTargetFile.FromSource(FileSource1, загружено)
         ' The sprite strip depends on the replay year: 2018 has its own strip, later years use the
         ' 2019 one, and earlier years keep the 2017 one.
         If годРандома = 2018 Then
-            ranksBitmap = New Bitmap(loadTargetFile.FromSource("ui_battleResult_rangi2018.png", stathered))
+            ranksBitmap = New Bitmap(loadTargetFile.FromSource("ui_battleResult_rangi2018.png", загружено))
         ElseIf годРандома > 2018 Then
-            ranksBitmap = New Bitmap(loadTargetFile.FromSource("ui_battleResult_rangi2019.png", stathered))
+            ranksBitmap = New Bitmap(loadTargetFile.FromSource("ui_battleResult_rangi2019.png", загружено))
         End If
-        ' stathered reflects the last strip that was loaded. If that load failed, no chevrons are
+        ' загружено reflects the last strip that was loaded. If that load failed, no chevrons are
         ' set in either table.
-        If Not stathered Then Return
+        If Not загружено Then Return
 
         For i = 0 To DataGridView1.RowCount - 1
             Dim rank As String = DataGridView1.Item("rank1", i).Value
             Dim tmpBmp As New Bitmap(24, 24)
             ' Each rank has a 24 px cell in a horizontal sprite strip that starts at x 1, so rank
-            ' 3 is read from x 1 + 24*2 = 49. Despite its name, y is the X coordinate. The rank
-            ' cell must hold numeric text, or CDbl throws.
-            Dim y = CType(1 + 24 * (CDbl(rank) - 1), Integer)
-            Dim trg As New Rectangle(y, 1, 24, 24)
+            ' 3 is read from x 1 + 24*2 = 49. The rank cell must hold numeric text, or CDbl throws.
+            Dim смещениеX = CType(1 + 24 * (CDbl(rank) - 1), Integer)
+            Dim trg As New Rectangle(смещениеX, 1, 24, 24)
 
             Using g As Graphics = Graphics.FromImage(tmpBmp)
                 g.DrawImage(ranksBitmap, New Rectangle(0, 0, 24, 24), trg, GraphicsUnit.Pixel)
@@ -44,8 +43,8 @@ Partial Public Class frm_UI_BattleResult
         For i = 0 To DataGridView2.RowCount - 1
             Dim rank As String = DataGridView2.Item("rank2", i).Value
             Dim tmpBmp As New Bitmap(24, 24)
-            Dim y = CType(1 + 24 * (CDbl(rank) - 1), Integer)
-            Dim trg As New Rectangle(y, 1, 24, 24)
+            Dim смещениеX = CType(1 + 24 * (CDbl(rank) - 1), Integer)
+            Dim trg As New Rectangle(смещениеX, 1, 24, 24)
 
             Using g As Graphics = Graphics.FromImage(tmpBmp)
                 g.DrawImage(ranksBitmap, New Rectangle(0, 0, trg.Width, trg.Height), trg, GraphicsUnit.Pixel)
@@ -62,12 +61,12 @@ Partial Public Class frm_UI_BattleResult
 
         For i = 0 To DataGridView1.RowCount - 1
             Dim file As String = DataGridView1.Item("badge1", i).Value
-            Dim stathered As Boolean = False
+            Dim загружено As Boolean = False
             ' The badge cell must hold a string, because Count fails on Nothing. An empty name
             ' gives a 1x1 placeholder instead of a file load.
-            Dim badge As Bitmap = If(file.Count > 0, loadTargetFile.FromSource(file, stathered), New Bitmap(1, 1))
+            Dim badge As Bitmap = If(file.Count > 0, loadTargetFile.FromSource(file, загружено), New Bitmap(1, 1))
             ' Only a badge that loaded goes through СместитьБейдж; anything else is shown as is.
-            If stathered Then
+            If загружено Then
                 DataGridView1.Item("badge1pic", i).Value = СместитьБейдж(badge)
             Else
                 DataGridView1.Item("badge1pic", i).Value = badge
@@ -77,9 +76,9 @@ Partial Public Class frm_UI_BattleResult
 
         For i = 0 To DataGridView2.RowCount - 1
             Dim file As String = DataGridView2.Item("badge2", i).Value
-            Dim stathered As Boolean = False
-            Dim badge As Bitmap = If(file.Count > 0, loadTargetFile.FromSource(file, stathered), New Bitmap(1, 1))
-            If stathered Then
+            Dim загружено As Boolean = False
+            Dim badge As Bitmap = If(file.Count > 0, loadTargetFile.FromSource(file, загружено), New Bitmap(1, 1))
+            If загружено Then
                 DataGridView2.Item("badge2pic", i).Value = СместитьБейдж(badge)
             Else
                 DataGridView2.Item("badge2pic", i).Value = badge
@@ -248,7 +247,7 @@ Partial Public Class frm_UI_BattleResult
     Sub ПоказатьРезультатыИгрока(battle_id As String, Optional номерМашины As Integer = 0)
         Dim loadTargetFile As New Cls_GetBitmap()
         идетПерерисовкаРезультатовИгрока = True
-        Dim stathered As Boolean
+        Dim загружено As Boolean
 
         Dim используемыеМашиныCount As Integer = Mod_MyReplays.ThisReplay.Arena.Gamers(battle_id).ИспользованоМашин()
         ' In developer mode the label lists the medal count, then each medal's Russian name.
@@ -287,18 +286,18 @@ Partial Public Class frm_UI_BattleResult
             If ВБоюЕстьСменаМашин = True Then
                 If номерМашины = 0 Then RadioButton0.Checked = True
                 If используемыеМашиныCount > 1 Then
-                    Dim KOL As Object() = New Object() {RadioButton0, RadioButton1, RadioButton2, RadioButton3, RadioButton4, RadioButton5, RadioButton6, RadioButton7}
+                    Dim радиокнопки As Object() = New Object() {RadioButton0, RadioButton1, RadioButton2, RadioButton3, RadioButton4, RadioButton5, RadioButton6, RadioButton7}
                     RadioButton0.Visible = True
                     RadioButton0.Text = "Все танки (" & используемыеМашиныCount & ")"
                     ' Only seven vehicle buttons exist; vehicles past the seventh get no button.
                     For i As Integer = 1 To 7
-                        Dim RadioN As Object = KOL(i)
+                        Dim радиокнопка As Object = радиокнопки(i)
                         If используемыеМашиныCount >= i Then
-                            RadioN.Text = Mod_MyReplays.ThisReplay.Arena.Gamers(battle_id).Vehicles(
+                            радиокнопка.Text = Mod_MyReplays.ThisReplay.Arena.Gamers(battle_id).Vehicles(
                                 Mod_MyReplays.ThisReplay.Arena.Gamers(battle_id).UsedVehicles(i - 1)).Prefs.МашинаКратко
-                            RadioN.Visible = True
+                            радиокнопка.Visible = True
                         Else
-                            RadioN.Visible = False
+                            радиокнопка.Visible = False
                         End If
                     Next
                 Else
@@ -332,10 +331,10 @@ Partial Public Class frm_UI_BattleResult
         Dim img = PictureTank.Image
         If img IsNot Nothing Then PictureTank.Image.Dispose()
 
-        ' An empty file name skips loading, and stathered then stays False, so both an empty name
+        ' An empty file name skips loading, and загружено then stays False, so both an empty name
         ' and a failed load end up showing veh_noImage.
-        Dim tmpTank = If(filename.Count > 0, loadTargetFile.FromSource(filename, stathered), My.Resources.veh_noImage)
-        If Not stathered Then tmpTank = My.Resources.veh_noImage
+        Dim tmpTank = If(filename.Count > 0, loadTargetFile.FromSource(filename, загружено), My.Resources.veh_noImage)
+        If Not загружено Then tmpTank = My.Resources.veh_noImage
         PictureTank.BackgroundImage = tmpTank
 
         идетПерерисовкаРезультатовИгрока = False
@@ -389,7 +388,7 @@ Partial Public Class frm_UI_BattleResult
         Dim pointAchiev As Integer = 440
 
         Dim loadTargetFile As New Cls_GetBitmap()
-        Dim stathered As Boolean
+        Dim загружено As Boolean
         Dim ImageAch As Bitmap
 
         Dim startY As Integer
@@ -405,7 +404,7 @@ Partial Public Class frm_UI_BattleResult
                     g.DrawImage(ImageFond, pointAchivSnaybera, 1, размерПиктограммыМедали, размерПиктограммыМедали)
                 End Using
             End If
-            ImageAch = loadTargetFile.FromSource(titlImage, stathered)
+            ImageAch = loadTargetFile.FromSource(titlImage, загружено)
             g.DrawImage(ImageAch, pointAchivSnaybera, 1, размерПиктограммыМедали, размерПиктограммыМедали)
 
             startY = pointAchivSnaybera
@@ -424,7 +423,7 @@ Partial Public Class frm_UI_BattleResult
         For i = 0 To AchievosБезОфицЛента.Count - 1
             Dim someAchiev As String = AchievosБезОфицЛента.Item(i)
             Dim titlImage As String = AchievosИгрока(someAchiev).PictNorm
-            ImageAch = loadTargetFile.FromSource(titlImage, stathered)
+            ImageAch = loadTargetFile.FromSource(titlImage, загружено)
             g.DrawImage(ImageAch, pointAchiev, 1, размерПиктограммыМедали, размерПиктограммыМедали)
 
             startY = pointAchiev
