@@ -287,42 +287,40 @@ Public Class Cls_WR_Gamer
     ''' gives 2000 + 1200 = 3200.
     ''' </summary>
     Public Sub ПосчитатьСуммарныйУрон()
-        Dim УронРадиоРазведки As Integer = 0
-        Dim УронГуслиРычаги As Integer = 0
+        Dim УронПоГусле As Integer = 0
+        Dim УронПоЗасвету As Integer = 0
         Dim УронЗаСтанПротивников As Integer = 0
         Dim УронПрямой As Integer = 0
 
-        ' The first two locals receive the track and spotting sums crosswise to their names. Only
-        ' the maximum is kept, so which local holds which sum does not change the result.
-        For Each карта As String In Vehicles.Keys
-            УронРадиоРазведки += Vehicles(карта).Results.ПереданоУронаПоГусле
-            УронГуслиРычаги += Vehicles(карта).Results.ПереданоУронаПоЗасвету
-            УронЗаСтанПротивников += Vehicles(карта).Results.ПереданоУронаПоСтану
-            УронПрямой += Vehicles(карта).Results.НанесеноУрона
+        For Each ключМашины As String In Vehicles.Keys
+            УронПоГусле += Vehicles(ключМашины).Results.ПереданоУронаПоГусле
+            УронПоЗасвету += Vehicles(ключМашины).Results.ПереданоУронаПоЗасвету
+            УронЗаСтанПротивников += Vehicles(ключМашины).Results.ПереданоУронаПоСтану
+            УронПрямой += Vehicles(ключМашины).Results.НанесеноУрона
 
         Next
-        Dim УронПоВторичным_шаблон As Integer = УронРадиоРазведки
-        If УронГуслиРычаги > УронПоВторичным_шаблон Then
-            УронПоВторичным_шаблон = УронГуслиРычаги
+        Dim МаксУронСодействия As Integer = УронПоГусле
+        If УронПоЗасвету > МаксУронСодействия Then
+            МаксУронСодействия = УронПоЗасвету
         End If
-        If УронЗаСтанПротивников > УронПоВторичным_шаблон Then
-            УронПоВторичным_шаблон = УронЗаСтанПротивников
+        If УронЗаСтанПротивников > МаксУронСодействия Then
+            МаксУронСодействия = УронЗаСтанПротивников
         End If
-        Me.Result.СуммарныйУрон = УронПрямой + УронПоВторичным_шаблон
+        Me.Result.СуммарныйУрон = УронПрямой + МаксУронСодействия
 
     End Sub
 
     Public Function Получить_ПолученоОчковЗахватаБазы() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоОчковЗахватаБазы
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоОчковЗахватаБазы
         Next
         Return результат
     End Function
     Public Function Получить_ЗаработаноКредитов() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ЗаработаноКредитов
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ЗаработаноКредитов
         Next
         Return результат
     End Function
@@ -330,58 +328,58 @@ Public Class Cls_WR_Gamer
 
     Public Function Получить_ПереданоУронаПоЗасвету() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПереданоУронаПоЗасвету
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПереданоУронаПоЗасвету
         Next
         Return результат
     End Function
     Public Function Получить_ПереданоУронаПоСтану() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПереданоУронаПоСтану
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПереданоУронаПоСтану
         Next
         Return результат
     End Function
     Public Function Получить_ПереданоУронаПоГусле() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПереданоУронаПоГусле
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПереданоУронаПоГусле
         Next
         Return результат
     End Function
 
     Public Function Получить_ЗаблокированоУрона() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ЗаблокированоУрона
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ЗаблокированоУрона
         Next
         Return результат
     End Function
     Public Function Получить_ПоврежденоПротивников() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПоврежденоПротивников
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПоврежденоПротивников
         Next
         Return результат
     End Function
     Public Function Получить_ПолученоЧистогоОпыта() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоЧистогоОпыта
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоЧистогоОпыта
         Next
         Return результат
     End Function
     Public Function Получить_НанесеноУрона() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.НанесеноУрона
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.НанесеноУрона
         Next
         Return результат
     End Function
     Public Function Получить_ПолученоУрона() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоУрона
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоУрона
         Next
         Return результат
     End Function
@@ -389,23 +387,23 @@ Public Class Cls_WR_Gamer
 
     Public Function Получить_ПолученоУронаБезЗасвета() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоУронаБезЗасвета
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоУронаБезЗасвета
         Next
         Return результат
     End Function
     Public Function Получить_СколькоРазУничтожен() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.СколькоРазУничтожен
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.СколькоРазУничтожен
         Next
         Return результат
     End Function
 
     Public Function Получить_ПрямыхПопаданийВПротивника() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПрямыхПопаданийВПротивника
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПрямыхПопаданийВПротивника
         Next
         Return результат
     End Function
@@ -413,16 +411,16 @@ Public Class Cls_WR_Gamer
 
     Public Function Получить_НанесеноОскФугасныхПовреждений() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.НанесеноОскФугасныхПовреждений
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.НанесеноОскФугасныхПовреждений
         Next
         Return результат
     End Function
 
     Public Function Получить_ПолученоОскФугасныхПовреждений() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоОскФугасныхПовреждений
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоОскФугасныхПовреждений
         Next
         Return результат
     End Function
@@ -430,46 +428,46 @@ Public Class Cls_WR_Gamer
 
     Public Function Получить_ПолученоПрямыхПопаданий() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоПрямыхПопаданий
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоПрямыхПопаданий
         Next
         Return результат
     End Function
 
     Public Function Получить_СбитоОчковЗахватаБазы() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.СбитоОчковЗахватаБазы
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.СбитоОчковЗахватаБазы
         Next
         Return результат
     End Function
     Public Function Получить_Фрагов() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.Фрагов
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.Фрагов
         Next
         Return результат
     End Function
     Public Function Получить_ОсталосьЗдоровья() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ОсталосьЗдоровья
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ОсталосьЗдоровья
         Next
         Return результат
     End Function
 
     Public Function Получить_ПродолжительностьЖизниВБою() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПродолжительностьЖизниВБою
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПродолжительностьЖизниВБою
         Next
         Return результат
     End Function
 
     Public Function Получить_ПродолжительностьЖизниВБоюСДвоеточием() As String
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПродолжительностьЖизниВБою
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПродолжительностьЖизниВБою
         Next
         Return ЧислоВМинутыСекунды(результат)
     End Function
@@ -490,65 +488,65 @@ Public Class Cls_WR_Gamer
 
     Public Function Получить_ПолученоПопаданийБезУрона() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоПопаданийБезУрона
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоПопаданийБезУрона
         Next
         Return результат
     End Function
     Public Function Получить_ПробитийПоПротивникам() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПробитийПоПротивникам
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПробитийПоПротивникам
         Next
         Return результат
     End Function
     Public Function Получить_Пробитий() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.Пробитий
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.Пробитий
         Next
         Return результат
     End Function
     Public Function Получить_ПолученоПробитий() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоПробитий
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоПробитий
         Next
         Return результат
     End Function
     Public Function Получить_ПолученоПотенциальногоУрона() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПолученоПотенциальногоУрона
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПолученоПотенциальногоУрона
         Next
         Return результат
     End Function
     Public Function Получить_Выездов() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.Выездов
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.Выездов
         Next
         Return результат
     End Function
     Public Function Получить_Выстрелов() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.Выстрелов
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.Выстрелов
         Next
         Return результат
 
     End Function
     Public Function Получить_НанесеноСнайперскогоУрона() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.НанесеноСнайперскогоУрона
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.НанесеноСнайперскогоУрона
         Next
         Return результат
     End Function
     Public Function Получить_Засвечено() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.Засвечено
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.Засвечено
         Next
         Return результат
     End Function
@@ -558,30 +556,30 @@ Public Class Cls_WR_Gamer
     ''' </summary>
     Public Function Получить_ПродолжительностьСтанаПоПротивникам() As Double
         Dim результат As Double = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПродолжительностьСтанаПоПротивникам
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПродолжительностьСтанаПоПротивникам
         Next
         Return результат
     End Function
     Public Function Получить_ЗастаненоПротивников() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ЗастаненоПротивников
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ЗастаненоПротивников
         Next
         Return результат
     End Function
     Public Function Получить_КоличествоКритов() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.КоличествоКритов
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.КоличествоКритов
         Next
         Return результат
     End Function
 
     Public Function Получить_СлучаевНанесенияСтана() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.СлучаевНанесенияСтана
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.СлучаевНанесенияСтана
         Next
         Return результат
 
@@ -589,22 +587,22 @@ Public Class Cls_WR_Gamer
 
     Public Function Получить_НанесеноУронаПоСоюзникам() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.НанесеноУронаПоСоюзникам
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.НанесеноУронаПоСоюзникам
         Next
         Return результат
     End Function
     Public Function Получить_УничтоженоСоюзников() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.УничтоженоСоюзников
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.УничтоженоСоюзников
         Next
         Return результат
     End Function
     Public Function Получить_ПротивниковПолучившихУрон() As Integer
         Dim результат As Integer = 0
-        For Each карта As String In Vehicles.Keys
-            результат += Vehicles(карта).Results.ПротивниковПолучившихУрон
+        For Each ключМашины As String In Vehicles.Keys
+            результат += Vehicles(ключМашины).Results.ПротивниковПолучившихУрон
         Next
         Return результат
     End Function
