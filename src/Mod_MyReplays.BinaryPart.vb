@@ -29,8 +29,8 @@ Partial Module Mod_MyReplays
         Dim extractorClassType = extractorAssembly.GetType("BinaryExtractor.Cls_Extractor")
         Dim extractor = Activator.CreateInstance(extractorClassType)
         Dim DecryptedDataBlockMethod = extractorClassType.GetMethod("GetDecryptedData")
-        Dim Слова() As Object = {decryptKey, ThisReplay.BinaryPart.SourceDataBlock}
-        ThisReplay.BinaryPart.UnzippedDataBlock = CType(DecryptedDataBlockMethod.Invoke(extractor, Слова), Byte())
+        Dim аргументы() As Object = {decryptKey, ThisReplay.BinaryPart.SourceDataBlock}
+        ThisReplay.BinaryPart.UnzippedDataBlock = CType(DecryptedDataBlockMethod.Invoke(extractor, аргументы), Byte())
 
         If ThisReplay.BinaryPart.UnzippedDataBlock.Count < 10 Then
             Throw New ArgumentException("Binary not unzipped!")
@@ -179,16 +179,16 @@ Partial Module Mod_MyReplays
         End If
 
         If ThisReplay.BinaryPart.ChatMessages.Count > 0 Then
-            Dim sb_аа = New StringBuilder
+            Dim sbЧата = New StringBuilder
 
-            sb_аа.AppendLine(началоЧата & "<dl>")
+            sbЧата.AppendLine(началоЧата & "<dl>")
 
             For Each строка In ThisReplay.BinaryPart.ChatMessages
-                sb_аа.AppendLine("<p>" & строка & "</p>")
+                sbЧата.AppendLine("<p>" & строка & "</p>")
             Next
 
-            sb_аа.AppendLine("</dl>" & конецЧата)
-            ThisReplay.BinaryPart.ChatContent = sb_аа.ToString()
+            sbЧата.AppendLine("</dl>" & конецЧата)
+            ThisReplay.BinaryPart.ChatContent = sbЧата.ToString()
 
         End If
     End Sub

@@ -153,40 +153,40 @@ Partial Module Mod_MyReplays
 
             If ThisReplay.Matrix.WgId_Cluster.Keys.Count > 1 Then
                 ' Only the four clusters that have links are counted. "china" players add to no
-                ' count and not to SumOfWgIds.
+                ' count and not to учтеноИгроков.
                 Dim russ As Int32 = 0
                 Dim euro As Int32 = 0
                 Dim usa As Int32 = 0
                 Dim asia As Int32 = 0
 
-                Dim SumOfWgIds As Int32 = 0
+                Dim учтеноИгроков As Int32 = 0
 
                 For Each wgid In ThisReplay.Matrix.WgId_Cluster.Keys
 
                     Select Case LCase(ThisReplay.Matrix.WgId_Cluster(wgid))
                         Case "ru"
                             russ += 1
-                            SumOfWgIds += 1
+                            учтеноИгроков += 1
 
                         Case "eu"
                             euro += 1
-                            SumOfWgIds += 1
+                            учтеноИгроков += 1
 
                         Case "na"
                             usa += 1
-                            SumOfWgIds += 1
+                            учтеноИгроков += 1
 
                         Case "asia"
                             asia += 1
-                            SumOfWgIds += 1
+                            учтеноИгроков += 1
                     End Select
                 Next
 
                 ' A cluster is picked only when every counted player maps to it. For example, 9
-                ' "ru" and 1 "eu" give SumOfWgIds 10, which equals no count, so the result is
-                ' "Test". When no player is counted, e.g. all "china", SumOfWgIds is 0 and equals
+                ' "ru" and 1 "eu" give учтеноИгроков 10, which equals no count, so the result is
+                ' "Test". When no player is counted, e.g. all "china", учтеноИгроков is 0 and equals
                 ' russ first, giving "RU". The case order decides such ties.
-                Select Case SumOfWgIds
+                Select Case учтеноИгроков
                     Case Is = russ
                         ThisReplay.Arena.ServerPrefs.ServerCluster = "RU"
                     Case Is = euro

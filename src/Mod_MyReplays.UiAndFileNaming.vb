@@ -50,7 +50,7 @@ Partial Module Mod_MyReplays
 
         ' Counts the author plus squad mates, so 1 means a solo battle. Only the first two squad
         ' mates get columns. A third is never read.
-        Dim этоРота = ThisReplay.Author.Squaders.Count + 1
+        Dim размерВзвода = ThisReplay.Author.Squaders.Count + 1
 
         Dim ВторичныйТекст As String
         Dim КолонкаТекст As String = ""
@@ -59,8 +59,8 @@ Partial Module Mod_MyReplays
 
         ' Squad mate entries are used as keys into Gamers in the same way as the author's
         ' BattleId.
-        Dim НикСовзвод1 = If(этоРота > 1, ThisReplay.Author.Squaders(0), "")
-        Dim НикСовзвод2 = If(этоРота > 2, ThisReplay.Author.Squaders(1), "")
+        Dim НикСовзвод1 = If(размерВзвода > 1, ThisReplay.Author.Squaders(0), "")
+        Dim НикСовзвод2 = If(размерВзвода > 2, ThisReplay.Author.Squaders(1), "")
 
 
         Dim Колонка_Автор = "Автор реплея"
@@ -73,15 +73,15 @@ Partial Module Mod_MyReplays
 
         ПодробнаяТаблица += КолонкаТекст & НормализоватьСтроку(Len(КолонкаТекст & Колонка_Автор), ДлинаПерваяКолонка) & Колонка_Автор
 
-        If этоРота > 1 Then
+        If размерВзвода > 1 Then
             ВторичныйТекст = Колонка_Совзвод1
             ПодробнаяТаблица += НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & ВторичныйТекст
         End If
-        If этоРота > 2 Then
+        If размерВзвода > 2 Then
             ВторичныйТекст = Колонка_Совзвод2
             ПодробнаяТаблица += НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & ВторичныйТекст
         End If
-        If этоРота > 1 Then
+        If размерВзвода > 1 Then
             ВторичныйТекст = Колонка_Взводом
             ПодробнаяТаблица += НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & ВторичныйТекст
         End If
@@ -118,12 +118,12 @@ Partial Module Mod_MyReplays
 
                 ' Each mate's share is taken against the rebuilt team total. For example, 900 of
                 ' 6000 is 15%, so the combined column shows 25 + 15 = 40%.
-                If этоРота > 1 Then
+                If размерВзвода > 1 Then
                     Dim НанесеноВторым = ThisReplay.Arena.Gamers(НикСовзвод1).Result.НанесеноУрона
                     ВторойПроцентОбщегоУрона = НанесеноВторым / ОбщийУронКоманды * 100
                     ПроцентОбщегоУрона += ВторойПроцентОбщегоУрона
                 End If
-                If этоРота > 2 Then
+                If размерВзвода > 2 Then
                     Dim НанесеноТретьим = ThisReplay.Arena.Gamers(НикСовзвод2).Result.НанесеноУрона
                     ТретийПроцентОбщегоУрона = НанесеноТретьим / ОбщийУронКоманды * 100
                     ПроцентОбщегоУрона += ТретийПроцентОбщегоУрона
@@ -132,15 +132,15 @@ Partial Module Mod_MyReplays
                 ВторичныйТекст = Math.Round(ЧистыйПроцентОбщегоУрона, 1) & "%"
                 СтрокаДобавленныхПроцентовОбъединенныхКоманд += КолонкаТекст & НормализоватьСтроку(Len(КолонкаТекст & ВторичныйТекст), ДлинаПерваяКолонка) & ВторичныйТекст
 
-                If этоРота > 1 Then
+                If размерВзвода > 1 Then
                     ВторичныйТекст = Math.Round(ВторойПроцентОбщегоУрона, 1) & "%"
                     СтрокаДобавленныхПроцентовОбъединенныхКоманд += НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & ВторичныйТекст
                 End If
-                If этоРота > 2 Then
+                If размерВзвода > 2 Then
                     ВторичныйТекст = Math.Round(ТретийПроцентОбщегоУрона, 1) & "%"
                     СтрокаДобавленныхПроцентовОбъединенныхКоманд += НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & ВторичныйТекст
                 End If
-                If этоРота > 1 Then
+                If размерВзвода > 1 Then
                     ВторичныйТекст = Math.Round(ПроцентОбщегоУрона, 1) & "%"
                     СтрокаДобавленныхПроцентовОбъединенныхКоманд += НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & ВторичныйТекст
                 End If
@@ -196,7 +196,7 @@ Partial Module Mod_MyReplays
 
                 СтрокаИзМногихАвтор &= Автор
 
-                If этоРота > 1 Then
+                If размерВзвода > 1 Then
                     Ключ = ThisReplay.Arena.Gamers(НикСовзвод1).GetVehiclesFirstKey
                     If ThisReplay.Arena.Gamers(НикСовзвод1).Vehicles(Ключ).Tags.ContainsKey(ФормулаЯчейки) Then
                         Совзвод1 = Convert.ToDouble(ThisReplay.Arena.Gamers(НикСовзвод1).Vehicles(Ключ).Tags(ФормулаЯчейки))
@@ -210,7 +210,7 @@ Partial Module Mod_MyReplays
                     СтрокаИзМногихСовзвод1 &= Совзвод1
                 End If
 
-                If этоРота > 2 Then
+                If размерВзвода > 2 Then
                     Ключ = ThisReplay.Arena.Gamers(НикСовзвод2).GetVehiclesFirstKey
                     If ThisReplay.Arena.Gamers(НикСовзвод2).Vehicles(Ключ).Tags.ContainsKey(ФормулаЯчейки) Then
                         Совзвод2 = Convert.ToDouble(ThisReplay.Arena.Gamers(НикСовзвод2).Vehicles(Ключ).Tags(ФормулаЯчейки))
@@ -237,17 +237,17 @@ Partial Module Mod_MyReplays
             Next
 
             ПодробнаяТаблица &= КолонкаТекст & НормализоватьСтроку(Len(КолонкаТекст & СтрокаИзМногихАвтор), ДлинаПерваяКолонка) & СтрокаИзМногихАвтор
-            If этоРота > 1 Then
+            If размерВзвода > 1 Then
                 ВторичныйТекст = СтрокаИзМногихСовзвод1
                 ПодробнаяТаблица &= НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & СтрокаИзМногихСовзвод1
             End If
 
-            If этоРота > 2 Then
+            If размерВзвода > 2 Then
                 ВторичныйТекст = СтрокаИзМногихСовзвод2
                 ПодробнаяТаблица &= НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & СтрокаИзМногихСовзвод2
             End If
 
-            If этоРота > 1 Then
+            If размерВзвода > 1 Then
                 ВторичныйТекст = СтрокаИзМногихОбщие
                 ПодробнаяТаблица &= НормализоватьСтроку(Len(ВторичныйТекст), ДлинаСтобцовПоследующих) & СтрокаИзМногихОбщие
             End If
@@ -354,9 +354,9 @@ Partial Module Mod_MyReplays
             'заполняем ячейку Позиция в команде
             For i = 0 To ВзводСортировка(Ключ1).Count - 1
                 Dim Временно = Split(ВзводСортировка(Ключ1)(i), "|")
-                Dim К = Временно(5)
+                Dim ключИгрока = Временно(5)
                 ' Positions are 1-based and counted separately within each team.
-                ThisReplay.Arena.Gamers(К).ПозицияВкоманде = i + 1
+                ThisReplay.Arena.Gamers(ключИгрока).ПозицияВкоманде = i + 1
             Next
         Next
 

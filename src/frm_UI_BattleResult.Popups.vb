@@ -320,22 +320,22 @@ Partial Public Class frm_UI_BattleResult
         'Конец обязательного раздела
         '---------------------------------------------------
 
-        Dim ЯВсёЗагрузил_Внутри_ГетБитмэк As Boolean
-        Dim обрабатыватьДанныеПоКартинке As Cls_GetBitmap = New Cls_GetBitmap
+        Dim загружено As Boolean
+        Dim картинки As Cls_GetBitmap = New Cls_GetBitmap
         Dim ЭтаАчивка As Cls_WR_AchievementInfo
         ЭтаАчивка = ThisReplay.Arena.Gamers(выбранныйВТаблице_BattleID).Achievments(кодАчивки)
         ' When FromSource reports a failed load, the stock big image is used instead.
-        Dim Тамимаж As Bitmap
+        Dim картинкаНаграды As Bitmap
 
-        Тамимаж = обрабатыватьДанныеПоКартинке.FromSource(ЭтаАчивка.PictBig, ЯВсёЗагрузил_Внутри_ГетБитмэк)
+        картинкаНаграды = картинки.FromSource(ЭтаАчивка.PictBig, загружено)
 
         'Ссылаемся на класс ачивки, получаем от него путь, затем отдаём путь классу get_bitmap. Если он вернёт False, то берём дефолтный рисунок ачивки.
 
         'Если не смогли получить картинку
-        If ЯВсёЗагрузил_Внутри_ГетБитмэк = False Then
-            Тамимаж = My.Resources.achiev_noImage_big
+        If загружено = False Then
+            картинкаНаграды = My.Resources.achiev_noImage_big
         End If
-        ФормаОписанияАчивки.PictureBox1.Image = Тамимаж
+        ФормаОписанияАчивки.PictureBox1.Image = картинкаНаграды
 
         ФормаОписанияАчивки.Label2.Text = ЭтаАчивка.NameRussian
         ' The text is built as description, condition, repeat count, then history. The escape
