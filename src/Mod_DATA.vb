@@ -69,7 +69,6 @@ Public Class cls_DATA_servers
                 ' lookup is then repeated with the name typed into the prompt.
                 сервер = InputBox("Найден неизвестный сервер!" & vbNewLine & "Нужно добавить его в cls_DATA_servers",
                          "Неизвестный сервер!", сервер)
-                сервер = сервер
                 результат = ПолучитьКластер(сервер)
             Else
                 ' Outside that mode an unknown server does not stop processing; it is only

@@ -29,35 +29,35 @@ Partial Module Mod_MyReplays
                ThisReplay.Author.Result.ПолученаСтепень = ThisReplay.Arena.Gamers(Gamer).AchievmentTags(Achievment)
                ThisReplay.Author.Result.ПолученаСтепеньВпервые = True
             Else
-               Dim ИмяПодразделаИзнечной As String = GetWotData.ПолучитьКодНаграды(Achievment, AchievCodeVersion)
+               Dim КодНаграды As String = GetWotData.ПолучитьКодНаграды(Achievment, AchievCodeVersion)
                ' A tag with no award code for this client version is skipped.
-               If ИмяПодразделаИзнечной.Count = 0 Then Continue For
-               Dim ИмяПодразделаОригинал As String = ИмяПодразделаИзнечной
-               Dim ИмяПодразделаБезКоротышки As String = ИмяПодразделаИзнечной
+               If КодНаграды.Count = 0 Then Continue For
+               Dim КодКартинки As String = КодНаграды
+               Dim КодТекста As String = КодНаграды
                ' A leading "&" marks a ranked award. The text tables use the code without the "&",
                ' while the picture name gets the rank appended below.
-               If ИмяПодразделаИзнечной(0) = "&" Then
-                  ИмяПодразделаБезКоротышки = Mid(ИмяПодразделаИзнечной, 2)
+               If КодНаграды(0) = "&" Then
+                  КодТекста = Mid(КодНаграды, 2)
                End If
-               Dim AchievNumber As Integer = Array.IndexOf(ПолеТаблицы(AchievCode, "указательКодов"), ИмяПодразделаБезКоротышки)
+               Dim AchievNumber As Integer = Array.IndexOf(ПолеТаблицы(AchievCode, "указательКодов"), КодТекста)
                If AchievNumber = -1 Then
                   ' If the code is not in the key table, the same code with "Medal" appended is
                   ' tried. When that matches, both the picture code and the text code keep the
                   ' suffix.
-                  AchievNumber = Array.IndexOf(ПолеТаблицы(AchievCode, "указательКодов"), ИмяПодразделаБезКоротышки & "Medal")
+                  AchievNumber = Array.IndexOf(ПолеТаблицы(AchievCode, "указательКодов"), КодТекста & "Medal")
                   If AchievNumber > -1 Then
-                     ИмяПодразделаОригинал &= "Medal"
-                     ИмяПодразделаБезКоротышки &= "Medal"
+                     КодКартинки &= "Medal"
+                     КодТекста &= "Medal"
                   End If
                End If
                If AchievNumber = -1 Then Continue For
-               Dim Вкусности As String() = Split(ПолеТаблицы(AchievCode, "матрицаУказателей")(AchievNumber), "|")
-               Dim АчивкаДляВерсииКлиента As Integer = Array.IndexOf(ПолеТаблицы(AchievCode, "указательВерсийКлиента"), AchievCodeVersion)
+               Dim ИндексыОписаний As String() = Split(ПолеТаблицы(AchievCode, "матрицаУказателей")(AchievNumber), "|")
+               Dim СтолбецВерсии As Integer = Array.IndexOf(ПолеТаблицы(AchievCode, "указательВерсийКлиента"), AchievCodeVersion)
                ' A client version missing from the version list falls back to column 0.
-               If АчивкаДляВерсииКлиента = -1 Then АчивкаДляВерсииКлиента = 0
+               If СтолбецВерсии = -1 Then СтолбецВерсии = 0
                ' The entry is a "|" list of indexes into the text table, one per client version.
-               Dim ИндексВерсии As Integer = Вкусности(АчивкаДляВерсииКлиента)
-               Dim ОписанияПоПорядку As String() = Split(ПолеТаблицы(AchievText, "массивОписаний")(ИндексВерсии), "|")
+               Dim ИндексОписания As Integer = ИндексыОписаний(СтолбецВерсии)
+               Dim ОписанияПоПорядку As String() = Split(ПолеТаблицы(AchievText, "массивОписаний")(ИндексОписания), "|")
                Dim achiev As New Cls_WR_AchievementInfo
                ' Only a description with exactly ten fields makes an award. Any other count drops
                ' it.
@@ -75,8 +75,8 @@ Partial Module Mod_MyReplays
                   achiev.TagValue = Achievment
                   achiev.TagExtension = ThisReplay.Arena.Gamers(Gamer).AchievmentTags(Achievment)
                   achiev.TagOriginal = "[" & Achievment & ", " & achiev.TagExtension & "]"
-                  If ИмяПодразделаИзнечной(0) = "&" Then
-                        ИмяПодразделаОригинал = ИмяПодразделаБезКоротышки & achiev.TagExtension
+                  If КодНаграды(0) = "&" Then
+                        КодКартинки = КодТекста & achiev.TagExtension
                         Dim СтепеньРимская As String = ""
                         ' Ranks 1–4 become I–IV in the name. For example, a "&" code with
                         ' extension 2 gets the picture code of the plain code plus "2" and the
@@ -94,11 +94,11 @@ Partial Module Mod_MyReplays
                         achiev.NameRussian = Replace(achiev.NameRussian, "%(rank)s", СтепеньРимская & " степени")
                      End If
 
-                  achiev.PictNorm = GetWotData.ПолучитьИмяФайла_НаградаНаЛенту(ИмяПодразделаОригинал, AchievCodeVersion)
-                  achiev.PictBig = GetWotData.ПолучитьИмяФайла_НаградаБольшая(ИмяПодразделаОригинал, ThisReplay.ClientVersion.ForAchievementBig)
-                  achiev.CodeHard = ИмяПодразделаИзнечной
-                  achiev.CodePict = ИмяПодразделаОригинал
-                  achiev.CodeText = ИмяПодразделаБезКоротышки
+                  achiev.PictNorm = GetWotData.ПолучитьИмяФайла_НаградаНаЛенту(КодКартинки, AchievCodeVersion)
+                  achiev.PictBig = GetWotData.ПолучитьИмяФайла_НаградаБольшая(КодКартинки, ThisReplay.ClientVersion.ForAchievementBig)
+                  achiev.CodeHard = КодНаграды
+                  achiev.CodePict = КодКартинки
+                  achiev.CodeText = КодТекста
                   ' For a repeated picture code, the first award stays and later ones are ignored.
                   If ThisReplay.Arena.Gamers(Gamer).Achievments.ContainsKey(achiev.CodePict) = False Then
                      ThisReplay.Arena.Gamers(Gamer).Achievments.Add(achiev.CodePict, achiev)
@@ -114,7 +114,6 @@ Partial Module Mod_MyReplays
          If ThisReplay.CommonTags.ContainsKey("markOfMastery") Then
             Dim ПолученаСтепень As String = If(ThisReplay.CommonTags.ContainsKey("markOfMastery"), ThisReplay.CommonTags("markOfMastery"), "")
             Dim ДоЭтогоСтепень As String = If(ThisReplay.CommonTags.ContainsKey("prevMarkOfMastery"), ThisReplay.CommonTags("prevMarkOfMastery"), "-1")
-            ДоЭтогоСтепень = ДоЭтогоСтепень
             ThisReplay.Author.Result.ПолученаСтепень = ПолученаСтепень
             If ДоЭтогоСтепень <> "-1" Then
                If Convert.ToInt32(ДоЭтогоСтепень) < Convert.ToInt32(ПолученаСтепень) Then

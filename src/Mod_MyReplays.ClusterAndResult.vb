@@ -228,10 +228,6 @@ Partial Module Mod_MyReplays
                     If RegFromNick.ContainsKey("_EU") Then СуммаОкончанийРоссийскихНиков += RegFromNick("_EU")
                     If RegFromNick.ContainsKey("_US") Then СуммаОкончанийРоссийскихНиков += RegFromNick("_US")
 
-                    If СуммаОкончанийРоссийскихНиков > 1 AndAlso СуммаОкончанийРоссийскихНиков < ThisReplay.Matrix.Nickname_BattleId.Keys.Count / 2 Then
-                        СуммаОкончанийРоссийскихНиков = СуммаОкончанийРоссийскихНиков
-                    End If
-
                     ' Either condition alone is enough, and exactly half counts. With 4 nicks, 2
                     ' ending in "_RU" give 2 >= 2 and mark the battle "Test". Clearing the flag
                     ' also keeps the account-number result below from overwriting "Test".

@@ -12,7 +12,7 @@ Partial Module Mod_MyReplays
         ' Never reassigned.
         Dim Финансы_ПодсчетMixed As Boolean = True
 
-        Dim ТрудовыеСбережения As Integer = 0
+        Dim ЗатратыНаСнаряжение As Integer = 0
         Dim ПолученоЗагрузка As Integer = 0
         Dim ПолученоСеребра As Integer = 0
         Dim ШтрафПодраздел As Integer = 0
@@ -20,7 +20,7 @@ Partial Module Mod_MyReplays
         Dim ПолученоКристаллы As Integer = 0
         Dim ПремиСеребро As Integer = 0
         ' Starts at 0 and changes only by the "avatar" entry's event credits.
-        Dim вЕдине_ПодРазделимостьПремия As Integer = 0
+        Dim СереброЗаСобытия As Integer = 0
         Dim ПолученоЗолото As Integer = 0
         Dim ПолученоСвободногоОпыта As Integer = 0
         Dim ПолученоОпыта As Integer = 0
@@ -36,7 +36,7 @@ Partial Module Mod_MyReplays
         Dim ОригиналОпыт As Integer = 0
         Dim ОригиналОпытШтраф As Integer = 0
 
-        Dim ПрейзПремия As Integer = 0
+        Dim ВКопилку As Integer = 0
         Dim Премиум_Серебро_Процент As Integer = 0
         Dim Премиум_Серебро_Процент10 As Integer = 0
         Dim ПолученоПремОпыт As Integer = 0
@@ -132,7 +132,7 @@ Partial Module Mod_MyReplays
                 ПромежуточныйСвободныйОпыт += ПолучитьЧислоИз_personal_Кортеж("subtotalFreeXP")
                 ФактическийСвободныйОпыт += ПолучитьЧислоИз_personal_Кортеж("factualFreeXP")
                 ПолученоЗагрузка += ПолучитьЧислоИз_personal_ПеречислениеПростое("autoLoadCost")
-                ТрудовыеСбережения += ПолучитьЧислоИз_personal_ПеречислениеПростое("autoEquipCost")
+                ЗатратыНаСнаряжение += ПолучитьЧислоИз_personal_ПеречислениеПростое("autoEquipCost")
 
                 НовогоднийСеребро_Процент = ПолучитьЧислоИз_personal_Кортеж("newYearCreditsFactor100")
                 Премиум_Серебро_Процент = ПолучитьЧислоИз_personal_Кортеж("premiumCreditsFactor100")
@@ -167,7 +167,7 @@ Partial Module Mod_MyReplays
                     For Each key As String In ReplayObjects(1).Словари("personal").Словари.Keys
                         If key = "avatar" Then
                             Личная_КорректировкаСеребраИмеетсяIsBool = True
-                            вЕдине_ПодРазделимостьПремия += ПолучитьЧислоИз_personal_battleID_Кортеж(key, "eventCredits")
+                            СереброЗаСобытия += ПолучитьЧислоИз_personal_battleID_Кортеж(key, "eventCredits")
                             ' The "avatar" entry contributes only its event credits. Its factors,
                             ' totals and piggy bank are not read.
                             Continue For
@@ -213,7 +213,7 @@ Partial Module Mod_MyReplays
                         ' The flag is set whenever the tag exists, even if the amount is zero.
                         If ReplayObjects(1).Словари("personal").Словари(key).Кортежи.ContainsKey("piggyBank") Then
                             ThisReplay.RollResult.Серебро_ДобавлениеВХранилищеВключено = True
-                            ПрейзПремия += ПолучитьЧислоИз_personal_battleID_Кортеж(key, "piggyBank")
+                            ВКопилку += ПолучитьЧислоИз_personal_battleID_Кортеж(key, "piggyBank")
                         End If
 
                         ПолученоСеребра += ПолучитьЧислоИз_personal_battleID_Кортеж(key, "credits")
@@ -240,7 +240,7 @@ Partial Module Mod_MyReplays
                         ПромежуточныйСвободныйОпыт += ПолучитьЧислоИз_personal_battleID_Кортеж(key, "subtotalFreeXP")
                         ФактическийСвободныйОпыт += ПолучитьЧислоИз_personal_battleID_Кортеж(key, "factualFreeXP")
                         ПолученоЗагрузка += ПолучитьЧислоИз_personal_battleID_ПеречислениеПростое(key, "autoLoadCost")
-                        ТрудовыеСбережения += ПолучитьЧислоИз_personal_battleID_ПеречислениеПростое(key, "autoEquipCost")
+                        ЗатратыНаСнаряжение += ПолучитьЧислоИз_personal_battleID_ПеречислениеПростое(key, "autoEquipCost")
 
                         НовогоднийСеребро_Процент = ПолучитьЧислоИз_personal_battleID_Кортеж(key, "newYearCreditsFactor100")
                         Премиум_Серебро_Процент = ПолучитьЧислоИз_personal_battleID_Кортеж(key, "premiumCreditsFactor100")
@@ -270,7 +270,7 @@ Partial Module Mod_MyReplays
 
             ' Ammo, equipment and repair costs do not depend on premium, so both modes get the
             ' same total.
-            Dim ВсеЗатраты As Integer = ПолученоЗагрузка + ТрудовыеСбережения + ПолученоРемонт
+            Dim ВсеЗатраты As Integer = ПолученоЗагрузка + ЗатратыНаСнаряжение + ПолученоРемонт
             ThisReplay.RollResult.Серебро_БезПремиума.ВсеЗатраты = ВсеЗатраты
             ThisReplay.RollResult.Серебро_ПодПремиумом.ВсеЗатраты = ВсеЗатраты
 
@@ -293,7 +293,7 @@ Partial Module Mod_MyReplays
             ThisReplay.RollResult.Серебро_ПодПремиумом.НачисленоЗаБой = Math.Ceiling(ОригиналСеребро / 100 * Премиум_Серебро_Процент)
 
             ' i is the part of the event credits that did not come from the "avatar" entry.
-            Dim i As Integer = ПремиСеребро - вЕдине_ПодРазделимостьПремия
+            Dim i As Integer = ПремиСеребро - СереброЗаСобытия
 
             If Личная_КорректировкаСеребраИмеетсяIsBool AndAlso i > 0 Then
                 If Not Личная_ПодПремаОпытаIsBool Then
@@ -303,7 +303,7 @@ Partial Module Mod_MyReplays
                     ' 150. With no base credits it stays unscaled. The Double result is rounded
                     ' when it is stored back into i.
                     i = If(ThisReplay.RollResult.Серебро_БезПремиума.НачисленоЗаБой > 0, i / ThisReplay.RollResult.Серебро_БезПремиума.НачисленоЗаБой * ThisReplay.RollResult.Серебро_ПодПремиумом.НачисленоЗаБой, i)
-                    ThisReplay.RollResult.Серебро_ПодПремиумом.БонусЗаБоевыеЗадачиИСобытия = вЕдине_ПодРазделимостьПремия + i
+                    ThisReplay.RollResult.Серебро_ПодПремиумом.БонусЗаБоевыеЗадачиИСобытия = СереброЗаСобытия + i
                     ThisReplay.RollResult.Серебро_БезПремиума.БонусЗаБоевыеЗадачиИСобытия = ПремиСеребро
                 Else
 
@@ -314,7 +314,7 @@ Partial Module Mod_MyReplays
                         ' For a premium player the scaling runs the other way. For example, i =
                         ' 150 with 1500 premium and 1000 base credits gives 100.
                         i = If(ThisReplay.RollResult.Серебро_ПодПремиумом.НачисленоЗаБой > 0, i / ThisReplay.RollResult.Серебро_ПодПремиумом.НачисленоЗаБой * ThisReplay.RollResult.Серебро_БезПремиума.НачисленоЗаБой, i)
-                        ThisReplay.RollResult.Серебро_БезПремиума.БонусЗаБоевыеЗадачиИСобытия = вЕдине_ПодРазделимостьПремия + i
+                        ThisReplay.RollResult.Серебро_БезПремиума.БонусЗаБоевыеЗадачиИСобытия = СереброЗаСобытия + i
                         ThisReplay.RollResult.Серебро_ПодПремиумом.БонусЗаБоевыеЗадачиИСобытия = ПремиСеребро
                     End If
                 End If
@@ -354,11 +354,11 @@ Partial Module Mod_MyReplays
             ThisReplay.RollResult.Серебро_Штраф = (ШтрафСеребро + ШтрафПодраздел) * -1
             ThisReplay.RollResult.Серебро_Ремонт = ПолученоРемонт * -1
 
-            ThisReplay.RollResult.Серебро_ПополнениеСнаряжения = ТрудовыеСбережения * -1
+            ThisReplay.RollResult.Серебро_ПополнениеСнаряжения = ЗатратыНаСнаряжение * -1
             ThisReplay.RollResult.СереброНаЛенту = ПолученоСеребра
 
 
-            ThisReplay.RollResult.Серебро_ДобавленоВХранилищеФакт = ПрейзПремия
+            ThisReplay.RollResult.Серебро_ДобавленоВХранилищеФакт = ВКопилку
 
 
             ThisReplay.RollResult.ОпытНаЛенту = НачисленоОпыт
@@ -446,7 +446,7 @@ Partial Module Mod_MyReplays
         If ReplayObjects(1).Словари("personal").Словари(key).Кортежи.ContainsKey(tag) Then Return Convert.ToBoolean(ReplayObjects(1).Словари("personal").Словари(key).Кортежи(tag)) Else Return False
     End Function
     Public Function ПолучитьБулевоИз_personal_Кортеж(tag As String) As Boolean
-        Dim наФас As Boolean = False
+        Dim результат As Boolean = False
 
         If ReplayObjects(1).Словари("personal").Кортежи.ContainsKey(tag) Then
             Dim считано As String = ReplayObjects(1).Словари("personal").Кортежи(tag)
@@ -454,18 +454,16 @@ Partial Module Mod_MyReplays
             ' the result False.
             Select Case считано
                 Case "true"
-                    наФас = True
+                    результат = True
                 Case "false"
-                    наФас = False
+                    результат = False
                 Case "01"
-                    наФас = True
+                    результат = True
                 Case "0"
-                    наФас = False
-                Case Else
-                    наФас = наФас
+                    результат = False
             End Select
         End If
-        Return наФас
+        Return результат
     End Function
 
     ''' <summary>

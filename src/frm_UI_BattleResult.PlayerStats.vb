@@ -522,8 +522,6 @@ Partial Public Class frm_UI_BattleResult
                                                 Case "na"
                                                     nicName_NickName_Сравнение &= $"_NA"
                                                     nicName_Name = $"{Mid(nicName, 1, nicName.Count - 3)} (USA)"
-                                                Case Else
-                                                    nicName_NickName_Сравнение = nicName_NickName_Сравнение
                                             End Select
                                         End If
                                 End Select
