@@ -33,16 +33,16 @@ Public Class Cls_WorkWithClients
 			)
 		GetInstalledClientPath(arrPutiKlientam)
 
-		For Each NN In arrPutiKlientam
+		For Each путьКлиента In arrPutiKlientam
 
 			'для учёта пустых папок
 			Dim counterMyClients As Integer = GlobalPref.AllMyClients.Keys.Count
 
-			SearchClientInFolder(NN)
+			SearchClientInFolder(путьКлиента)
 
 			' No new client appeared under this folder, so it is recorded as empty.
 			If counterMyClients = GlobalPref.AllMyClients.Keys.Count Then
-				GlobalPref.FoldersWithoutClient.Add(NN)
+				GlobalPref.FoldersWithoutClient.Add(путьКлиента)
 			End If
 
 		Next
@@ -70,8 +70,7 @@ Public Class Cls_WorkWithClients
 	Public Sub SearchClientInFolder(ByVal fold As String)
 
 		'проверяем, не папка ли это клиента
-		Dim ЭтоПапкаКлиентаPrice = ЭтоПапкаКлиента(fold)
-		Select Case ЭтоПапкаКлиентаPrice
+		Select Case ЭтоПапкаКлиента(fold)
 			Case False
 			Case True
 
@@ -86,8 +85,8 @@ Public Class Cls_WorkWithClients
 		' An unreadable folder (for example, access denied) is skipped together with its subtree.
 		Try
 			folds = Directory.GetDirectories(fold)
-			For Each NNSob In folds
-				SearchClientInFolder(NNSob)
+			For Each подпапка In folds
+				SearchClientInFolder(подпапка)
 			Next
 		Catch ex As Exception
 		End Try
