@@ -33,16 +33,16 @@ Public Class Cls_WorkWithClients
 			)
 		GetInstalledClientPath(arrPutiKlientam)
 
-		For Each путьКлиента In arrPutiKlientam
+		For Each папкаПоиска In arrPutiKlientam
 
 			'для учёта пустых папок
 			Dim counterMyClients As Integer = GlobalPref.AllMyClients.Keys.Count
 
-			SearchClientInFolder(путьКлиента)
+			SearchClientInFolder(папкаПоиска)
 
 			' No new client appeared under this folder, so it is recorded as empty.
 			If counterMyClients = GlobalPref.AllMyClients.Keys.Count Then
-				GlobalPref.FoldersWithoutClient.Add(путьКлиента)
+				GlobalPref.FoldersWithoutClient.Add(папкаПоиска)
 			End If
 
 		Next
