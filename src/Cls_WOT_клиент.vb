@@ -203,58 +203,58 @@ Public Class Cls_WOT_клиент
     Sub НайтиАрхив_wgpkg_ИзвлечьДату_versionXml(папкаИгры As String)
         '----------------------------- !!!! zip    zip 7z.exe должен находиться рядом с программой!  zip    zip -----------------------------
         ' https://www.7-zip.org/
-        Dim z_p = Application.StartupPath + "\" + "7z.exe"
-        If Not File.Exists(z_p) Then
+        Dim путь7z = Application.StartupPath + "\" + "7z.exe"
+        If Not File.Exists(путь7z) Then
             MsgBox("7z.exe не доступен, положите его рядом с этой программой!", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
         Dim папкаИгрыОбновления As String = папкаИгры + "\" + "updates"
         Dim подпапки = IO.Directory.GetDirectories(папкаИгрыОбновления)
-        Dim al As New ArrayList
+        Dim архивы As New ArrayList
         For Each папка In подпапки
             Dim files = IO.Directory.GetFiles(папка, "*client.wgpkg")
             If files.Count = 1 Then
                 Dim fi As New FileInfo(files(0))
-                Dim tt As String = fi.LastWriteTime.ToString("yyyy.MM.dd HH.mm.ss") + "|"
-                al.Add(tt + files(0))
+                Dim датаАрхива As String = fi.LastWriteTime.ToString("yyyy.MM.dd HH.mm.ss") + "|"
+                архивы.Add(датаАрхива + files(0))
             End If
         Next
-        al.Sort()
+        архивы.Sort()
         Dim lastUpdatesFileName = папкаИгрыОбновления + "\" + "lastUpdate.txt"
         Dim lastUpdate = ""
         If File.Exists(lastUpdatesFileName) Then lastUpdate = File.ReadAllText(lastUpdatesFileName)
-        Dim ff1 = "version.xml"
-        Dim ff_2 = Path.Combine(папкаИгрыОбновления, ff1)
-        Dim ff_3 = Path.Combine(папкаИгры, ff1)
+        Dim имяVersionXml = "version.xml"
+        Dim извлечённыйVersionXml = Path.Combine(папкаИгрыОбновления, имяVersionXml)
+        Dim versionXmlКлиента = Path.Combine(папкаИгры, имяVersionXml)
         Dim ver = ""
-        If File.Exists(ff_3) Then
-            ver = ПолучитьУсечённуюВерсиюКлиентаИзXML(ff_3, True)
+        If File.Exists(versionXmlКлиента) Then
+            ver = ПолучитьУсечённуюВерсиюКлиентаИзXML(versionXmlКлиента, True)
         End If
-        Dim z_p_q As String = """" + z_p + """" ' 7zip
-        For i = 0 To al.Count - 1
-            Dim c3 = Split(al(al.Count - 1 - i), "|")
-            Dim f4 = c3(1)
-            If lastUpdate = f4 Then Exit Sub
-            Dim cmd = " e " + """" + f4 + """" + " -o" + """" + папкаИгрыОбновления + """ " + """" + ff1 + """"
+        Dim путь7zВКавычках As String = """" + путь7z + """" ' 7zip
+        For i = 0 To архивы.Count - 1
+            Dim части = Split(архивы(архивы.Count - 1 - i), "|")
+            Dim архив = части(1)
+            If lastUpdate = архив Then Exit Sub
+            Dim cmd = " e " + """" + архив + """" + " -o" + """" + папкаИгрыОбновления + """ " + """" + имяVersionXml + """"
             Dim pr As New Process
             pr.StartInfo.Arguments = cmd
-            pr.StartInfo.FileName = z_p_q
+            pr.StartInfo.FileName = путь7zВКавычках
             pr.StartInfo.UseShellExecute = False
             pr.StartInfo.CreateNoWindow = True
             pr.Start()
             pr.WaitForExit()
-            If File.Exists(ff_2) Then
-                If File.Exists(ff_3) = False Then
-                    File.Move(ff_2, ff_3)
+            If File.Exists(извлечённыйVersionXml) Then
+                If File.Exists(versionXmlКлиента) = False Then
+                    File.Move(извлечённыйVersionXml, versionXmlКлиента)
                 Else
-                    Dim v1 As String = ПолучитьУсечённуюВерсиюКлиентаИзXML(ff_2, True)
+                    Dim v1 As String = ПолучитьУсечённуюВерсиюКлиентаИзXML(извлечённыйVersionXml, True)
                     If v1 = ver Then
-                        Dim fi As New FileInfo(ff_3)
-                        fi.LastWriteTime = New FileInfo(ff_2).LastWriteTime
-                        ЗаписатьТекстВФайл(f4, lastUpdatesFileName)
+                        Dim fi As New FileInfo(versionXmlКлиента)
+                        fi.LastWriteTime = New FileInfo(извлечённыйVersionXml).LastWriteTime
+                        ЗаписатьТекстВФайл(архив, lastUpdatesFileName)
                     End If
                     ' удаляем извлечённую копию
-                    File.Delete(ff_2)
+                    File.Delete(извлечённыйVersionXml)
                     Exit For
                 End If
 
@@ -361,10 +361,10 @@ Public Class Cls_WOT_клиент
     Function СоздатьИмяАрхива(папкаИгры As String) As String
         Dim кластер As String = ВычислитьКластерКлиента(папкаИгры)
         If Len(кластер) > 0 Then кластер = " (" + кластер + ")"
-        Dim рев As String = "Клиент WoT " & ПолучитьПолнуюВерсиюКлиентаИзXML(папкаИгры) & кластер & " (" & ПолучитьДатуИзмененияКлиентаИзXML(папкаИгры, True) & ")"
-        рев = Replace(рев, vbTab, " ")
-        рев = Replace(рев, "  ", " ")
-        Return рев
+        Dim имяАрхива As String = "Клиент WoT " & ПолучитьПолнуюВерсиюКлиентаИзXML(папкаИгры) & кластер & " (" & ПолучитьДатуИзмененияКлиентаИзXML(папкаИгры, True) & ")"
+        имяАрхива = Replace(имяАрхива, vbTab, " ")
+        имяАрхива = Replace(имяАрхива, "  ", " ")
+        Return имяАрхива
     End Function
 
     Function ОбрезатьНольСправаНомераВерсии(версия As String) As String
