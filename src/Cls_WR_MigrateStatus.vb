@@ -25,10 +25,7 @@ Public Class Cls_WR_MigrateStatus
     Public Property Gamers_Block2_battleId_badges As Integer = 0
     Public Property Gamers_Block2_battleId_frags As Integer = 0
 
-    ''' <summary>
-    ''' The 0 initialiser converts to False, so both flags start unset.
-    ''' </summary>
-    Public Property МножественныеМашиныНевозможны As Boolean = 0
-    Public Property GorgeousOldBlock3 As Boolean = 0
+    Public Property МножественныеМашиныНевозможны As Boolean = False
+    Public Property GorgeousOldBlock3 As Boolean = False
 
 End Class

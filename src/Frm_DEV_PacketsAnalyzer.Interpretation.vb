@@ -297,8 +297,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
     Private Sub Button_Chat_Click(sender As Object, e As EventArgs) Handles Button_Chat.Click
         Me.Cursor = Cursors.AppStarting
         ComboBox_Len.Text = "----"
-        ' 35 is the same type that ПоказатьСообщениеЧата accepts as a chat packet.
-        ComboBox_Type.Text = "35"
+        ComboBox_Type.Text = CStr(TypePacketID.ChatMessage)
         ЗагрузитьСледующийПакет()
         Me.Cursor = Cursors.Default
     End Sub
@@ -347,7 +346,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
     End Function
 
     Public Sub ПоказатьСообщениеЧата()
-        If RePaColl.Loaded_Packet.Type <> 35 Then Exit Sub
+        If RePaColl.Loaded_Packet.Type <> TypePacketID.ChatMessage Then Exit Sub
         Dim байтыЧата As String = ""
         Dim Chars As String
         ' The chat text starts at byte 12 and leaves out the last byte. Each byte is written as a

@@ -18,7 +18,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
         ComboBox_Type.Items.Clear()
         ComboBox_Type.Items.AddRange(RePaColl.TypesForComboBox)
         ' The chat button depends on type 35 being present in the replay.
-        Button_Chat.Enabled = RePaColl.TypesForComboBox.Contains("35")
+        Button_Chat.Enabled = RePaColl.TypesForComboBox.Contains(CStr(TypePacketID.ChatMessage))
 
         ' Setting the index raises SelectedIndexChanged, which fills the length combo and the
         ' packet count label before the first packet is drawn.
@@ -207,10 +207,6 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
 
     Public Function ВычислитьКодПакета(вперед As Boolean, typeSelected As Integer, lenSelected As Integer, Optional ТочкаОтсчёта As Integer = -2) As Integer
 
-        ' doit is always True, so "Case doit" below is the forward branch; Select Case вперед
-        ' matches False first and True second.
-        Dim doit = True 'Я забил его как True. Т.е программа рассчитана на задание вперед
-
         ' ТочкаОтсчёта -2 means start from the loaded packet. Any larger value is used as the
         ' start itself, so -1 makes a forward search begin testing at packet 0.
         Dim PkNum = If(ТочкаОтсчёта > -2, ТочкаОтсчёта, RePaColl.Loaded_Packet.Numer)
@@ -240,7 +236,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                             Exit For
                         End If
                     Next
-                Case doit
+                Case True
                     Dim Index As Integer = PacketsList.FindIndex(Function(n) n > PkNum)
                     If Index = -1 Then Index = PacketsList.Count
                     For i = Index To PacketsList.Count - 1
@@ -270,7 +266,7 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
                             Exit For
                         End If
                     Next
-                Case doit
+                Case True
                     Dim Index As Integer = PkNum + 1
                     For i = Index To RePaColl.AllPacketsCount - 1
                         Dim Pack() As Byte = RePaColl.MyPackets(i)

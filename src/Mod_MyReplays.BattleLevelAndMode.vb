@@ -5,9 +5,7 @@ Partial Module Mod_MyReplays
 
 #Region "Функции для интерпретации"
     Public Function ИнтерпретироватьКак_Byte(x As Integer) As String
-        Dim b As Byte
-        b = Convert.ToByte(ThisReplay.BinaryPart.ZeroPacket(x))
-        Return Convert.ToString(b)
+        Return Convert.ToString(ThisReplay.BinaryPart.ZeroPacket(x))
     End Function
     Public Function ИнтерпретироватьКак_Int16(x As Integer) As String
         ' BinaryReader is little-endian, so byte x is the low byte. Bytes 34 12 (hex) read as

@@ -50,7 +50,7 @@ Partial Module Mod_MyReplays
 
         Dim data_plain_digits = ""
         For Each sym In packet_data
-            Dim c = ChrW(Convert.ToString(sym))
+            Dim c = ChrW(sym)
             If Char.IsDigit(c) Or Char.IsPunctuation(c) Then
                 data_plain_digits = data_plain_digits & c
             End If
