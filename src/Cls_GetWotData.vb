@@ -400,8 +400,7 @@ Public Class Cls_GetWotData
             strings = New Cls_Texts_Arena_strings
         End If
 
-        Dim id As String = ПолучитьСтрокуОписанийИзМатрицы(код, версияКлиента, keys, strings)
-        Return id
+        Return ПолучитьСтрокуОписанийИзМатрицы(код, версияКлиента, keys, strings)
     End Function
     Public Function ПолучитьСтрокуОписанийНашивки(кодНашивки As String, версияКлиента As String) As String
         Dim keys
@@ -414,8 +413,7 @@ Public Class Cls_GetWotData
             strings = New Cls_Texts_Badge_strings
         End If
 
-        Dim id As String = ПолучитьСтрокуОписанийИзМатрицы(кодНашивки, версияКлиента, keys, strings)
-        Return id
+        Return ПолучитьСтрокуОписанийИзМатрицы(кодНашивки, версияКлиента, keys, strings)
     End Function
     Public Function ПолучитьСтрокуОбъектовКарты(кодКарты As String, версияКлиента As String) As String
         Dim keys
@@ -428,8 +426,7 @@ Public Class Cls_GetWotData
             strings = New Cls_Texts_Map_strings
         End If
 
-        Dim id As String = ПолучитьСтрокуОписанийИзМатрицы(кодКарты, версияКлиента, keys, strings)
-        Return id
+        Return ПолучитьСтрокуОписанийИзМатрицы(кодКарты, версияКлиента, keys, strings)
     End Function
     Public Function ПолучитьСтрокуРазмеровКарты(кодКарты As String, версияКлиента As String) As String
         Dim keys
@@ -442,8 +439,7 @@ Public Class Cls_GetWotData
             strings = New Cls_Texts_MapSize_strings
         End If
 
-        Dim id As String = ПолучитьСтрокуОписанийИзМатрицы(кодКарты, версияКлиента, keys, strings)
-        Return id
+        Return ПолучитьСтрокуОписанийИзМатрицы(кодКарты, версияКлиента, keys, strings)
     End Function
     Public Function ПолучитьСтрокуОписанийТипаБоя(код As String, версияКлиента As String) As String
         Dim keys
@@ -456,8 +452,7 @@ Public Class Cls_GetWotData
             strings = New Cls_Texts_Type_strings
         End If
 
-        Dim id As String = ПолучитьСтрокуОписанийИзМатрицы(код, версияКлиента, keys, strings)
-        Return id
+        Return ПолучитьСтрокуОписанийИзМатрицы(код, версияКлиента, keys, strings)
     End Function
     Public Function ПолучитьСтрокуОписанийТанка(идТанка As String, версияКлиента As String) As String
         Dim keys

@@ -77,7 +77,7 @@ Public Class Cls_WR_GamerVehicle
 		Next
 	End Sub
 	Private Function Получить_ПройденоКилометров() As Double
-		If Tags.ContainsKey("mileage") = False Then Return "0"
+		If Tags.ContainsKey("mileage") = False Then Return 0
 		Dim mileage As Integer = Convert.ToInt32(Tags("mileage"))
 		' Divided by 1000 and kept to one decimal, so 12345 becomes 12.3.
 		Dim ПройденоКилометров As Double = Math.Round(mileage / 1000, 1)
@@ -222,9 +222,8 @@ Public Class Cls_WR_GamerVehicle
 		End Select
 	End Function
 	Private Function ПолучитьСтроку(tag As String) As String
-		If Tags.ContainsKey(tag) = False Then Return 0
-		Dim s As String = Tags(tag)
-		Return s
+		If Tags.ContainsKey(tag) = False Then Return "0"
+		Return Tags(tag)
 	End Function
 	Public Function ПолучитьПравуюПанельДляФормыИтогов()
 		Dim заголовок As String() = {
