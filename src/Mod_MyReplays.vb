@@ -239,8 +239,8 @@ Partial Module Mod_MyReplays
                     Next
                 End If
                 Dim team = .Tags("team")
-                Dim Su = ThisReplay.RollResult.TeamsResult.ContainsKey(team)
-                If Not Su Then
+                Dim командаУжеЕсть = ThisReplay.RollResult.TeamsResult.ContainsKey(team)
+                If Not командаУжеЕсть Then
                     Dim litleTeam As New TeamResult
                     If ПричинаУничтоженияТехники = "-1" Then
                         litleTeam.ВыжившихБойцов += 1
@@ -250,7 +250,7 @@ Partial Module Mod_MyReplays
                     ThisReplay.RollResult.TeamsResult.Add(team, litleTeam)
 
                 Else
-                    If Su = True Then
+                    If командаУжеЕсть = True Then
                         ThisReplay.RollResult.TeamsResult(team).ВсегоБойцов += 1
                         If ПричинаУничтоженияТехники = "-1" Then
                             ThisReplay.RollResult.TeamsResult(team).ВыжившихБойцов += 1
@@ -273,13 +273,13 @@ Partial Module Mod_MyReplays
     ''' </summary>
     Public Sub Enrich_AuthorResultForOldClients()
 
-        Dim AuthorId___ = ThisReplay.Author.BattleId
-        If ThisReplay.Arena.Gamers(AuthorId___).Vehicles.Count = 1 Then
-            Dim num___ = ThisReplay.Arena.Gamers(AuthorId___).GetVehiclesFirstKey
-            If ThisReplay.Arena.Gamers(AuthorId___).Vehicles(num___).Tags.Count = 0 Then
+        Dim authorId = ThisReplay.Author.BattleId
+        If ThisReplay.Arena.Gamers(authorId).Vehicles.Count = 1 Then
+            Dim vehicleKey = ThisReplay.Arena.Gamers(authorId).GetVehiclesFirstKey
+            If ThisReplay.Arena.Gamers(authorId).Vehicles(vehicleKey).Tags.Count = 0 Then
                 If ReplayObjects.Count > 4 AndAlso ReplayObjects(1).Словари.ContainsKey("personal") Then
                     If ReplayObjects(1).Словари("personal").Кортежи.Count > 0 Then
-                        ThisReplay.Arena.Gamers(AuthorId___).Vehicles(num___).Tags = ReplayObjects(1).Словари("personal").Кортежи
+                        ThisReplay.Arena.Gamers(authorId).Vehicles(vehicleKey).Tags = ReplayObjects(1).Словари("personal").Кортежи
                     End If
                 End If
             End If
