@@ -164,7 +164,7 @@ Public Class Cls_WOT_клиент
                     v = Replace(v, "<version>", "")
                     v = Replace(v, "</version>", "")
                     v = Replace(v, "v.", "")
-                    If включаяБилд = False Then
+                    If включаяБилд = False AndAlso InStr(v, "#") > 0 Then
                         v = Left(v, InStr(v, "#") - 1)
                     End If
                     Exit For
@@ -209,6 +209,7 @@ Public Class Cls_WOT_клиент
             Exit Sub
         End If
         Dim папкаИгрыОбновления As String = папкаИгры + "\" + "updates"
+        If Not Directory.Exists(папкаИгрыОбновления) Then Exit Sub
         Dim подпапки = IO.Directory.GetDirectories(папкаИгрыОбновления)
         Dim архивы As New ArrayList
         For Each папка In подпапки

@@ -50,10 +50,10 @@ Partial Public Class Frm_DEV_PacketsAnalyzer
         ЗагрузитьПакет(ВычислитьКодСледующегоПакета(-2))
     End Sub
     Public Sub ЗагрузитьСледующийПакет(typeSelected As Integer)
-        ЗагрузитьПакет(ВычислитьКодПакета(True, typeSelected))
+        ЗагрузитьПакет(ВычислитьКодПакета(True, typeSelected:=typeSelected))
     End Sub
     Public Sub ЗагрузитьСледующийПакет(typeSelected As Integer, lenSelected As Integer)
-        ЗагрузитьПакет(ВычислитьКодПакета(True, typeSelected, lenSelected))
+        ЗагрузитьПакет(ВычислитьКодПакета(True, typeSelected, lenSelected:=lenSelected))
     End Sub
 
     Public Sub ЗагрузитьПредыдущийПакет()

@@ -69,6 +69,9 @@ Public Class ClientsTests
         Assert.Equal({"v.1.26.0.0 #1240", "1.26.0.0", "EU", "SD"}, {b.ClientXml, b.ClientMods, b.ClientCluster, b.ClientType})
         Assert.Equal(New List(Of String) From {ехе(0), ехе(1)}, AllMyClientsGroups("1.26.0"))
         Assert.Equal("Empty", Path.GetFileName(FoldersWithoutClient.Single()))
+        ' A version line without a build number is read as it stands.
+        File.WriteAllText(Path.Combine(Path.GetDirectoryName(ехе(1)), "version.xml"), vbTab & "<version>v.1.26.0.0</version>")
+        Assert.Equal("1.26.0.0", New Cls_WOT_клиент().ПолучитьУсечённуюВерсиюКлиентаИзXML(Path.GetDirectoryName(ехе(1))))
     End Sub
 
     <Fact>

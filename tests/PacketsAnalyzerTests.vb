@@ -70,6 +70,8 @@ Public Class PacketsAnalyzerTests
     <Fact>
     Public Sub NextAndPreviousKeepToTheChosenType()
         Dim окно = Открыть()
+        окно.ЗагрузитьСледующийПакет(5)
+        Assert.Equal("Пакет № 2 из 9", окно.GroupBox_CurrentPacket.Text)
         окно.ComboBox_Type.SelectedItem = "5"
         Assert.Equal("Всего таких пакетов: 3", окно.Label_AboutPackets.Text)
 
